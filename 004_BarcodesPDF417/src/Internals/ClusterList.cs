@@ -1,0 +1,18 @@
+using System.Collections;
+using Barcodes.PDF417;
+
+namespace Barcodes.PDF417.Internals
+{
+	/// <summary>
+	/// Dedicated Class of ArrayList for the Barcode clusters
+	/// </summary>
+	internal class ClusterList : ArrayList
+	{
+		/// <summary>
+		/// The capacity only presizes the list, and items are untyped objects.
+		/// </summary>
+		public ClusterList(int cap) : base(cap)
+		{
+		}
+	}
+}
