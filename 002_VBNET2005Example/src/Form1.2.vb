@@ -1,4 +1,4 @@
-Imports Barcodes
+Imports VB.NET_2005_Example.Barcodes
 Imports System.Drawing.Printing
 
 Partial Public Class Form1

@@ -19,7 +19,7 @@ Partial Class Form1
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.BarcodeControl1 = New Barcodes.Barcode.BarcodeControl()
+        Me.BarcodeControl1 = New Global.Barcodes.Barcode.BarcodeControl()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.ComboBox1 = New System.Windows.Forms.ComboBox()
@@ -47,23 +47,25 @@ Partial Class Form1
         Me.Button4 = New System.Windows.Forms.Button()
         Me.Button5 = New System.Windows.Forms.Button()
         Me.Button6 = New System.Windows.Forms.Button()
+        Me.Print = New System.Windows.Forms.Button
+        Me.PrintDialog1 = New System.Windows.Forms.PrintDialog
         CType(Me.BarcodeControl1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'BarcodeControl1
         '
-        Me.BarcodeControl1.BarAlign = Barcodes.Barcode.BarAlignment.Center
+        Me.BarcodeControl1.BarAlign = Global.Barcodes.Barcode.BarAlignment.BarCenter
         Me.BarcodeControl1.BarText = "012345678912"
-        Me.BarcodeControl1.BarType = Barcodes.Barcode.BarcodeTypes.EAN13
+        Me.BarcodeControl1.BarType = Global.Barcodes.Barcode.BarcodeTypes.EAN13
         Me.BarcodeControl1.BarWidthReduction = 0
         Me.BarcodeControl1.CalcCheck = True
-        Me.BarcodeControl1.Code128CharSet = Barcodes.Barcode.Code128CharSets.Auto
+        Me.BarcodeControl1.Code128CharSet = Global.Barcodes.Barcode.Code128CharSets.C128Auto
         Me.BarcodeControl1.Font = New System.Drawing.Font("Courier New", 16.0!, System.Drawing.FontStyle.Bold)
         Me.BarcodeControl1.JPEGQuality = 100
         Me.BarcodeControl1.Location = New System.Drawing.Point(12, 9)
         Me.BarcodeControl1.Name = "BarcodeControl1"
         Me.BarcodeControl1.NonPrintingToTxt = True
-        Me.BarcodeControl1.Orientation = Barcodes.Barcode.Orientations.Degree0
+        Me.BarcodeControl1.Orientation = Global.Barcodes.Barcode.Orientations.Degrees0
         Me.BarcodeControl1.ShowCheck = True
         Me.BarcodeControl1.ShowGuard = True
         Me.BarcodeControl1.ShowQuietZone = True
@@ -72,7 +74,7 @@ Partial Class Form1
         Me.BarcodeControl1.Size = New System.Drawing.Size(275, 131)
         Me.BarcodeControl1.TabIndex = 0
         Me.BarcodeControl1.Text = "BarcodeControl1"
-        Me.BarcodeControl1.TextAlign = Barcodes.Barcode.TextAlignment.EAN2
+        Me.BarcodeControl1.TextAlign = Global.Barcodes.Barcode.TextAlignment.TxtEAN2
         Me.BarcodeControl1.TextBottomTop = True
         Me.BarcodeControl1.TextColor = System.Drawing.Color.Black
         Me.BarcodeControl1.Transparent = False
@@ -339,11 +341,27 @@ Partial Class Form1
         Me.Button6.Text = "About"
         Me.Button6.UseVisualStyleBackColor = True
         '
+        'Print
+        '
+        Me.Print.Location = New System.Drawing.Point(490, 330)
+        Me.Print.Name = "Print"
+        Me.Print.Size = New System.Drawing.Size(131, 23)
+        Me.Print.TabIndex = 28
+        Me.Print.Text = "Print"
+        Me.Print.UseVisualStyleBackColor = True
+        '
+        'PrintDialog1
+        '
+        Me.PrintDialog1.AllowPrintToFile = False
+        Me.PrintDialog1.Document = Me.PD
+        Me.PrintDialog1.UseEXDialog = True
+        '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(655, 360)
+        Me.Controls.Add(Me.Print)
         Me.Controls.Add(Me.Button6)
         Me.Controls.Add(Me.Button5)
         Me.Controls.Add(Me.Button4)
@@ -379,7 +397,7 @@ Partial Class Form1
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents BarcodeControl1 As Barcodes.Barcode.BarcodeControl
+    Friend WithEvents BarcodeControl1 As Global.Barcodes.Barcode.BarcodeControl
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
@@ -407,5 +425,7 @@ Partial Class Form1
     Friend WithEvents Button4 As System.Windows.Forms.Button
     Friend WithEvents Button5 As System.Windows.Forms.Button
     Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Print As System.Windows.Forms.Button
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
 
 End Class

@@ -1,7 +1,7 @@
 Imports System.Drawing.Printing
 Imports Barcodes.Barcode
 
-Public Class Form1
+Partial Public Class Form1
 
     Public Sub New()
         InitializeComponent()
@@ -79,8 +79,8 @@ Public Class Form1
         Dim lngWidth As Double
         ' The width is measured first and returned in lngWidth, so the saved image width follows
         ' the current text and type. The height is fixed at 100 pixels.
-        BarcodeControl1.GetBarcodeWidth(2, 1, 1, Dimensions.Pixels, Dimensions.Pixels, lngWidth)
-        BarcodeControl1.SaveToImageFile(lngWidth, 100, "c:\Barcode.bmp", 96, Dimensions.Pixels)
+        BarcodeControl1.GetBarcodeWidth(2, 1, 1, Dimensions.dmPixels, Dimensions.dmPixels, lngWidth)
+        BarcodeControl1.SaveToImageFile(lngWidth, 100, "c:\Barcode.bmp", 96, Dimensions.dmPixels)
     End Sub
 
     ' CopyToClipboard example
@@ -95,7 +95,7 @@ Public Class Form1
         formGraphics = Me.CreateGraphics()
         ' This draws straight onto the form surface. A repaint does not redraw it, so covering the
         ' form erases it.
-        BarcodeControl1.DrawBarcodeToSize(300, 5, 250, 100, Dimensions.Pixels, formGraphics)
+        BarcodeControl1.DrawBarcodeToSize(300, 5, 250, 100, Dimensions.dmPixels, formGraphics)
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
@@ -113,10 +113,10 @@ Public Class Form1
                      ByVal ev As PrintPageEventArgs)
         Dim lngWidth As Double
         ' The printer's own DPI is passed, so the measured width matches that device.
-        BarcodeControl1.GetBarcodeWidth(0.5, CInt(ev.Graphics.DpiX), CInt(ev.Graphics.DpiY), Dimensions.MilliMeter, Dimensions.MilliMeter, lngWidth)
+        BarcodeControl1.GetBarcodeWidth(0.5, CInt(ev.Graphics.DpiX), CInt(ev.Graphics.DpiY), Dimensions.dmMM, Dimensions.dmMM, lngWidth)
 
         ' left 10 mm, top 10 mm, the rounded width and a height of 25 mm
-        BarcodeControl1.DrawBarcodeToSize(10, 10, lngWidth, 25, Dimensions.MilliMeter, ev.Graphics)
+        BarcodeControl1.DrawBarcodeToSize(10, 10, lngWidth, 25, Dimensions.dmMM, ev.Graphics)
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
@@ -124,7 +124,7 @@ Public Class Form1
         OurBarcode = New BarcodeControl
         ' A fresh control has none of the choices made on this form. It writes to the same path as
         ' Button1.
-        OurBarcode.SaveToImageFile(250, 100, "c:\Barcode.bmp", 96, Dimensions.Pixels)
+        OurBarcode.SaveToImageFile(250, 100, "c:\Barcode.bmp", 96, Dimensions.dmPixels)
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
