@@ -1,4 +1,4 @@
-Imports Global.Barcodes.Barcode
+Imports Barcodes.Barcode
 
 Namespace Barcodes
 

@@ -36,7 +36,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub PD_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PD.PrintPage
+    Private Sub PD_PrintPageDirect(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PD.PrintPage
         aCode.Draw(e.Graphics)
     End Sub
 
