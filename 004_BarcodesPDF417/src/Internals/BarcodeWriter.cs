@@ -109,10 +109,10 @@ namespace Barcodes.PDF417.Internals
 			myXdimension = 3;
 			myHeightOFSegment = 0;
 			myTruncated = false;
-			// The fill colour defaults to white and the back colour to black. Note that
+			// The fill (bar) colour defaults to black and the back colour to white. Note that
 			// mySolidBrushC is built from myBackColor and mySolidBrushBC from myColorToFill.
-			myColorToFill = Color.White;
-			myBackColor = Color.Black;
+			myColorToFill = Color.Black;
+			myBackColor = Color.White;
 			myMonochrome = true;
 			myDisplayCode = false;
 			myErrorCorLev = ErrorCorrectionLevels.eclAuto;
