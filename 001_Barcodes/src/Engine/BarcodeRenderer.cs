@@ -1,0 +1,447 @@
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Drawing.Drawing2D;
+using System.Text;
+using Barcodes.Barcode;
+
+namespace Barcodes.Engine
+{
+    /// <summary>
+    /// The settings of one barcode, which the control reads and writes under these names, and the
+    /// drawing of the symbol they describe. A new renderer draws a readable EAN-13.
+    /// </summary>
+    internal sealed class BarcodeRenderer
+    {
+        /// <summary>
+        /// Bearer bars are this many modules thick.
+        /// </summary>
+        private const int BearerModules = 3;
+        private const string ControlNames = "NUL SOH STX ETX EOT ENQ ACK BEL BS HT LF VT FF CR SO SI DLE DC1 DC2 DC3 DC4 NAK SYN ETB CAN EM SUB ESC FS GS RS US";
+
+        internal string ue = "012345678912";                                // BarText
+        internal BarcodeTypes uf = BarcodeTypes.EAN13;                      // BarType
+        internal Orientations ug = Orientations.Degrees0;                   // Orientation
+        internal BarAlignment uh = BarAlignment.BarCenter;                  // BarAlign
+        internal bool ui = true;                                            // CalcCheck
+        internal Code128CharSets uj = Code128CharSets.C128Auto;             // Code128CharSet
+        internal Color uk = Color.White;                                    // BackColor
+        internal Color ul = Color.Black;                                    // ForeColor
+        internal Color um = Color.Black;                                    // TextColor
+        internal Font un = new Font("Arial", 10f);                          // Font
+        internal bool uo;                                                   // Transparent
+        /// <summary>
+        /// TextAlign. The EAN layouts, for EAN/UPC symbols (others centre their text): TxtEAN1 one
+        /// line centred under the symbol; TxtEAN2 the standard one, each digit under its symbol
+        /// character between the guard bars, the first digit of EAN-13, UPC-A and UPC-E left of the
+        /// symbol and the UPC-A and UPC-E check digit right of it; TxtEAN3 as TxtEAN2, with the quiet
+        /// zone marks of EAN-13 ('>') and EAN-8 ('<' and '>') when quiet zones are shown.
+        /// </summary>
+        internal TextAlignment up = TextAlignment.TxtEAN2;
+        internal bool uq = true;                                            // ShowCheck
+        internal bool ur = true;                                            // ShowGuard
+        internal bool us;                                                   // ShowStSt
+        internal bool ut = true;                                            // ShowText
+        internal bool uu = true;                                            // TextBottomTop: true puts the text below the bars
+        internal bool uv = true;                                            // TxtFullIndents
+        internal bool uw = true;                                            // ShowQuietZone
+        internal bool ux = true;                                            // NonPrintingToTxt
+        internal int uy = 100;                                              // JPEGQuality
+        internal int vc;                                                    // BarWidthReduction, percent of a module
+        internal double vd = 3d;                                            // Wide2NarrowRatio
+
+        /// <summary>
+        /// IsBarTextOk: whether BarText can be encoded in BarType.
+        /// </summary>
+        internal bool uz
+        {
+            get
+            {
+                return this.Encode() != null;
+            }
+        }
+
+        /// <summary>
+        /// MinBarcodeWidth: the width in pixels at one pixel a module, or 0 when the text cannot be
+        /// encoded.
+        /// </summary>
+        internal int vb
+        {
+            get
+            {
+                BarPattern p = this.Encode();
+                return p == null ? 0 : (int)Math.Ceiling(this.Modules(p) - 1e-9);
+            }
+        }
+
+        internal bool Turned
+        {
+            get
+            {
+                return this.ug == Orientations.Degrees90 || this.ug == Orientations.Degrees270;
+            }
+        }
+
+        /// <summary>
+        /// The symbol for the current settings, with its text made printable, or null when the text
+        /// cannot be encoded.
+        /// </summary>
+        internal BarPattern Encode()
+        {
+            string text = this.ue ?? "";
+            BarPattern p;
+            switch (this.uf)
+            {
+                case BarcodeTypes.Code128:
+                    p = Code128Encoder.Encode(text, this.uj);
+                    break;
+                case BarcodeTypes.UCCEAN128:
+                    p = Code128Encoder.EncodeGs1(text);
+                    break;
+                case BarcodeTypes.SSCC18:
+                    p = Code128Encoder.EncodeGs1Number("00", 18, text, this.ui, this.uq);
+                    break;
+                case BarcodeTypes.EAN14:
+                    p = Code128Encoder.EncodeGs1Number("01", 14, text, this.ui, this.uq);
+                    break;
+                case BarcodeTypes.EAN8:
+                case BarcodeTypes.EAN13:
+                case BarcodeTypes.UPCA:
+                case BarcodeTypes.UPCE:
+                case BarcodeTypes.EANAdd2:
+                case BarcodeTypes.EANAdd5:
+                    p = EanUpcEncoder.Encode(this.uf, text, this.ui, this.uq);
+                    break;
+                default:
+                    p = LinearSymbologies.Encode(this.uf, text, this.ui, this.uq, this.us, this.vd);
+                    break;
+            }
+            if (p != null)
+            {
+                p.Text = this.Printable(p.Text);
+            }
+            return p;
+        }
+
+        /// <summary>
+        /// Control characters and FNC1 to FNC4 become names in angle brackets with NonPrintingToTxt,
+        /// and are left out of the text without it.
+        /// </summary>
+        private string Printable(string text)
+        {
+            string[] names = ControlNames.Split(' ');
+            StringBuilder sb = new StringBuilder();
+            foreach (char c in text)
+            {
+                string name = c < ' ' ? names[c] : c == 127 ? "DEL" : c >= '\u00f1' && c <= '\u00f4' ? "FNC" + (c - '\u00f0') : null;
+                if (name == null)
+                {
+                    sb.Append(c);
+                }
+                else if (this.ux)
+                {
+                    sb.Append('<').Append(name).Append('>');
+                }
+            }
+            return sb.ToString();
+        }
+
+        /// <summary>
+        /// Bit 1: a digit is printed left of the guard bars; bit 2: one right of them.
+        /// </summary>
+        private int Outside()
+        {
+            bool upc = this.uf == BarcodeTypes.UPCA || this.uf == BarcodeTypes.UPCE;
+            if (!this.ut || this.up != TextAlignment.TxtEAN2 && this.up != TextAlignment.TxtEAN3 || !upc && this.uf != BarcodeTypes.EAN13)
+            {
+                return 0;
+            }
+            return upc && this.uq ? 3 : 1;
+        }
+
+        /// <summary>
+        /// Modules beside the bars: the quiet zones when shown, room for a digit printed outside
+        /// (eight modules), and side bearer bars.
+        /// </summary>
+        private void Margins(BarPattern p, out double left, out double right)
+        {
+            int outside = this.Outside();
+            double bearer = p.Bearer && this.uw ? BearerModules : 0;
+            left = Math.Max(this.uw ? p.QuietLeft : 0, (outside & 1) * 8) + bearer;
+            right = Math.Max(this.uw ? p.QuietRight : 0, (outside & 2) * 4) + bearer;
+        }
+
+        /// <summary>
+        /// The whole width of the symbol in modules, margins included.
+        /// </summary>
+        internal double Modules(BarPattern p)
+        {
+            double left, right;
+            this.Margins(p, out left, out right);
+            return Sum(p) + left + right;
+        }
+
+        private static double Sum(BarPattern p)
+        {
+            double sum = 0;
+            foreach (double w in p.Widths)
+            {
+                sum += w;
+            }
+            return sum;
+        }
+
+        /// <summary>
+        /// The stretches between guard bar groups, where EAN/UPC digits go, as pairs of positions in
+        /// modules from the first bar.
+        /// </summary>
+        private static List<double> Areas(BarPattern p)
+        {
+            List<double> areas = new List<double>();
+            double pos = 0, guardEnd = -1;
+            bool data = false;
+            for (int i = 0; i < p.Widths.Count; pos += (double)p.Widths[i++])
+            {
+                if (i % 2 != 0)
+                {
+                    continue;
+                }
+                if ((int)p.Heights[i] != BarPattern.HGuard)
+                {
+                    data = true;
+                    continue;
+                }
+                if (data && guardEnd >= 0)
+                {
+                    areas.Add(guardEnd);
+                    areas.Add(pos);
+                }
+                data = false;
+                guardEnd = pos + (double)p.Widths[i];
+            }
+            return areas;
+        }
+
+        /// <summary>
+        /// Device pixels one unit of g covers horizontally, or vertically. Display units count as
+        /// pixels, as they are on screens and bitmaps (fk draws on printers in pixels).
+        /// </summary>
+        private static double DevicePixels(Graphics g, bool vertical)
+        {
+            float[] m;
+            using (Matrix t = g.Transform)
+            {
+                m = t.Elements;
+            }
+            double dpi = vertical ? g.DpiY : g.DpiX;
+            GraphicsUnit u = g.PageUnit;
+            double unit = u == GraphicsUnit.Point ? dpi / 72 : u == GraphicsUnit.Inch ? dpi : u == GraphicsUnit.Document ? dpi / 300 : u == GraphicsUnit.Millimeter ? dpi / 25.4 : 1;
+            return unit * g.PageScale * (vertical ? Math.Sqrt(m[2] * m[2] + m[3] * m[3]) : Math.Sqrt(m[0] * m[0] + m[1] * m[1]));
+        }
+
+        /// <summary>
+        /// Paints the whole rectangle: the background unless Transparent, then the symbol. The font
+        /// size is multiplied by fontScale.
+        /// </summary>
+        internal void jv(Graphics g, Rectangle rc, double fontScale)
+        {
+            this.Draw(g, rc, fontScale);
+        }
+
+        internal void Draw(Graphics g, RectangleF rc, double fontScale)
+        {
+            if (!this.uo)
+            {
+                using (Brush back = new SolidBrush(this.uk))
+                {
+                    g.FillRectangle(back, rc);
+                }
+            }
+            BarPattern p = this.Encode();
+            if (p == null || rc.Width <= 0 || rc.Height <= 0)
+            {
+                return;
+            }
+            bool turned = this.Turned;
+            double ppu = DevicePixels(g, turned);
+            float w = turned ? rc.Height : rc.Width, h = turned ? rc.Width : rc.Height;
+            Font font = fontScale == 1d ? this.un : new Font(this.un.FontFamily, (float)(this.un.Size * fontScale), this.un.Style, this.un.Unit);
+            GraphicsState state = g.Save();
+            try
+            {
+                g.TranslateTransform(rc.X + rc.Width / 2f, rc.Y + rc.Height / 2f);
+                g.RotateTransform((float)this.ug);
+                g.TranslateTransform(-w / 2f, -h / 2f);
+                this.DrawSymbol(g, p, w, h, ppu, font);
+            }
+            finally
+            {
+                g.Restore(state);
+                if (font != this.un)
+                {
+                    font.Dispose();
+                }
+            }
+        }
+
+        /// <summary>
+        /// Draws the symbol unrotated into (0, 0, w, h). Modules of a pixel or more are snapped to
+        /// whole device pixels (ppu a unit), which may leave room that BarAlign distributes.
+        /// </summary>
+        private void DrawSymbol(Graphics g, BarPattern p, float w, float h, double ppu, Font font)
+        {
+            double left, right;
+            this.Margins(p, out left, out right);
+            double bars = Sum(p), x = w / (bars + left + right);
+            bool snap = x * ppu >= 1d;
+            if (snap)
+            {
+                x = Math.Floor(x * ppu + 1e-6) / ppu;
+            }
+            BarAlignment align = this.uh;
+            // Alignment is on the screen: turned by 180 or 270 degrees the symbol's left is on the right or bottom.
+            if (this.ug == Orientations.Degrees180 || this.ug == Orientations.Degrees270)
+            {
+                align = align == BarAlignment.BarLeft ? BarAlignment.BarRight : align == BarAlignment.BarRight ? BarAlignment.BarLeft : align;
+            }
+            double free = w - (bars + left + right) * x;
+            double frame = align == BarAlignment.BarLeft ? 0 : align == BarAlignment.BarRight ? free : free / 2;
+            frame = snap ? Math.Floor(frame * ppu + 0.5) / ppu : frame;
+            double x0 = frame + left * x, x1 = x0 + bars * x;
+            string text = this.ut ? p.Text : "";
+            double th = text.Length > 0 ? font.GetHeight(g) : 0;
+            double bw = p.Bearer ? BearerModules * x : 0, top = bw, bottom = h - th - bw;
+            List<double> areas = Areas(p);
+            bool eanText = th > 0 && areas.Count > 0 && (this.up == TextAlignment.TxtEAN2 || this.up == TextAlignment.TxtEAN3);
+            // Normal bars end at barEnd; guard bars reach into the EAN text, or 5 modules further otherwise.
+            double barEnd = bottom, guardEnd = eanText ? bottom + th / 2 : bottom;
+            if (!eanText && this.ur && p.Heights.Contains(BarPattern.HGuard))
+            {
+                barEnd = bottom - Math.Min(5 * x, (bottom - top) / 10);
+            }
+            double shortTop = barEnd - (barEnd - top) * 0.4, red = this.vc * x / 200;
+            using (Brush fore = new SolidBrush(this.ul))
+            {
+                void Fill(double l, double t, double r, double b)
+                {
+                    if (snap)
+                    {
+                        l = Math.Floor(l * ppu + 0.5) / ppu;
+                        r = Math.Max(Math.Floor(r * ppu + 0.5), l * ppu + 1) / ppu;
+                    }
+                    g.FillRectangle(fore, (float)l, (float)(this.uu ? t : h - b), (float)(r - l), (float)(b - t));
+                }
+
+                double pos = x0;
+                for (int i = 0; i < p.Widths.Count; pos += (double)p.Widths[i++] * x)
+                {
+                    int kind = (int)p.Heights[i];
+                    if (i % 2 == 0)
+                    {
+                        Fill(pos + red, kind == BarPattern.HShort ? shortTop : top, pos + (double)p.Widths[i] * x - red, kind == BarPattern.HGuard && this.ur ? guardEnd : barEnd);
+                    }
+                }
+                if (p.Bearer)
+                {
+                    double end = frame + (bars + left + right) * x;
+                    Fill(frame, 0, end, bw);
+                    Fill(frame, bottom, end, bottom + bw);
+                    if (this.uw)
+                    {
+                        Fill(frame, 0, frame + bw, bottom + bw);
+                        Fill(end - bw, 0, end, bottom + bw);
+                    }
+                }
+            }
+            if (th > 0)
+            {
+                this.DrawText(g, text, font, w, (float)(this.uu ? h - th : 0), (float)th, x0, x1, x, eanText ? areas : null);
+            }
+        }
+
+        /// <summary>
+        /// Draws the text in the band at y under the bars from x0 to x1 (modules of x), in the EAN
+        /// areas when given.
+        /// </summary>
+        private void DrawText(Graphics g, string text, Font font, float w, float y, float th, double x0, double x1, double x, List<double> areas)
+        {
+            using (Brush brush = new SolidBrush(this.um))
+            using (StringFormat sf = new StringFormat(StringFormat.GenericTypographic))
+            {
+                sf.FormatFlags |= StringFormatFlags.NoWrap | StringFormatFlags.NoClip | StringFormatFlags.MeasureTrailingSpaces;
+                void Put(string s, double at, StringAlignment a)
+                {
+                    // The layout box is twice the line height: some renderers drop a line that only just fits.
+                    sf.Alignment = a;
+                    g.DrawString(s, font, brush, new RectangleF((float)(a == StringAlignment.Near ? at : a == StringAlignment.Far ? at - w : at - w / 2), y, w, 2 * th), sf);
+                }
+
+                if (areas != null)
+                {
+                    int outside = this.Outside();
+                    if ((outside & 1) != 0)
+                    {
+                        Put(text.Substring(0, 1), x0 - 4.5 * x, StringAlignment.Center);
+                        text = text.Substring(1);
+                    }
+                    if ((outside & 2) != 0)
+                    {
+                        Put(text.Substring(text.Length - 1), x1 + 4.5 * x, StringAlignment.Center);
+                        text = text.Remove(text.Length - 1);
+                    }
+                    // Each area holds one digit per 7 modules, each centred under its symbol character.
+                    for (int k = 0, c = 0; k < areas.Count; k += 2)
+                    {
+                        int cells = Math.Max(1, (int)((areas[k + 1] - areas[k]) / 7));
+                        double cell = (areas[k + 1] - areas[k]) * x / cells;
+                        for (int j = 0; j < cells && c < text.Length; j++)
+                        {
+                            Put(text.Substring(c++, 1), x0 + areas[k] * x + (j + 0.5) * cell, StringAlignment.Center);
+                        }
+                    }
+                    if (this.up == TextAlignment.TxtEAN3 && this.uw && (this.uf == BarcodeTypes.EAN13 || this.uf == BarcodeTypes.EAN8))
+                    {
+                        Put(">", x1 + 4 * x, StringAlignment.Center);
+                        if (this.uf == BarcodeTypes.EAN8)
+                        {
+                            Put("<", x0 - 4 * x, StringAlignment.Center);
+                        }
+                    }
+                }
+                else if (this.up == TextAlignment.TxtLeft)
+                {
+                    Put(text, x0, StringAlignment.Near);
+                }
+                else if (this.up == TextAlignment.TxtRight)
+                {
+                    Put(text, x1, StringAlignment.Far);
+                }
+                else if (this.up == TextAlignment.TxtFull)
+                {
+                    // The characters evenly spaced over the bars: in equal cells with indents, else
+                    // the first and last flush with the ends.
+                    int n = text.Length;
+                    double a = x0, b = x1;
+                    if (this.uv)
+                    {
+                        a += (x1 - x0) / n / 2;
+                        b -= (x1 - x0) / n / 2;
+                    }
+                    else
+                    {
+                        a += g.MeasureString(text.Substring(0, 1), font, PointF.Empty, sf).Width / 2;
+                        b -= g.MeasureString(text.Substring(n - 1), font, PointF.Empty, sf).Width / 2;
+                    }
+                    for (int i = 0; i < n; i++)
+                    {
+                        Put(text.Substring(i, 1), n == 1 ? (a + b) / 2 : a + i * (b - a) / (n - 1), StringAlignment.Center);
+                    }
+                }
+                else
+                {
+                    Put(text, (x0 + x1) / 2, StringAlignment.Center);
+                }
+            }
+        }
+    }
+}
