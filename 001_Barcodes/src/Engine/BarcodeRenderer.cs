@@ -309,7 +309,7 @@ namespace Barcodes.Engine
             frame = snap ? Math.Floor(frame * ppu + 0.5) / ppu : frame;
             double x0 = frame + left * x, x1 = x0 + bars * x;
             string text = this.ut ? p.Text : "";
-            double th = text.Length > 0 ? font.GetHeight(g) : 0;
+            double th = text.Length > 0 ? font.GetHeight(g.DpiY) / ppu : 0;
             double bw = p.Bearer ? BearerModules * x : 0, top = bw, bottom = h - th - bw;
             List<double> areas = Areas(p);
             bool eanText = th > 0 && areas.Count > 0 && (this.up == TextAlignment.TxtEAN2 || this.up == TextAlignment.TxtEAN3);
@@ -355,15 +355,16 @@ namespace Barcodes.Engine
             }
             if (th > 0)
             {
-                this.DrawText(g, text, font, w, (float)(this.uu ? h - th : 0), (float)th, x0, x1, x, eanText ? areas : null);
+                this.DrawText(g, text, font, (float)(font.SizeInPoints * g.DpiY / 72 / ppu), (float)(this.uu ? h - th : 0), x0, x1, x, eanText ? areas : null);
             }
         }
 
         /// <summary>
-        /// Draws the text in the band at y under the bars from x0 to x1 (modules of x), in the EAN
-        /// areas when given.
+        /// Draws the text, em units high, in the band at y under the bars from x0 to x1 (modules of
+        /// x), in the EAN areas when given. The text is filled as outlines, which every device
+        /// places in the same units as the bars; Mono's DrawString does not on printers or in points.
         /// </summary>
-        private void DrawText(Graphics g, string text, Font font, float w, float y, float th, double x0, double x1, double x, List<double> areas)
+        private void DrawText(Graphics g, string text, Font font, float em, float y, double x0, double x1, double x, List<double> areas)
         {
             using (Brush brush = new SolidBrush(this.um))
             using (StringFormat sf = new StringFormat(StringFormat.GenericTypographic))
@@ -371,9 +372,23 @@ namespace Barcodes.Engine
                 sf.FormatFlags |= StringFormatFlags.NoWrap | StringFormatFlags.NoClip | StringFormatFlags.MeasureTrailingSpaces;
                 void Put(string s, double at, StringAlignment a)
                 {
-                    // The layout box is twice the line height: some renderers drop a line that only just fits.
                     sf.Alignment = a;
-                    g.DrawString(s, font, brush, new RectangleF((float)(a == StringAlignment.Near ? at : a == StringAlignment.Far ? at - w : at - w / 2), y, w, 2 * th), sf);
+                    using (GraphicsPath path = new GraphicsPath())
+                    {
+                        path.AddString(s, font.FontFamily, (int)font.Style, em, new PointF((float)at, y), sf);
+                        SmoothingMode mode = g.SmoothingMode;
+                        g.SmoothingMode = SmoothingMode.AntiAlias;
+                        g.FillPath(brush, path);
+                        g.SmoothingMode = mode;
+                    }
+                }
+                float Width(string s)
+                {
+                    using (GraphicsPath path = new GraphicsPath())
+                    {
+                        path.AddString(s, font.FontFamily, (int)font.Style, em, PointF.Empty, sf);
+                        return path.GetBounds().Width;
+                    }
                 }
 
                 if (areas != null)
@@ -429,8 +444,8 @@ namespace Barcodes.Engine
                     }
                     else
                     {
-                        a += g.MeasureString(text.Substring(0, 1), font, PointF.Empty, sf).Width / 2;
-                        b -= g.MeasureString(text.Substring(n - 1), font, PointF.Empty, sf).Width / 2;
+                        a += Width(text.Substring(0, 1)) / 2;
+                        b -= Width(text.Substring(n - 1)) / 2;
                     }
                     for (int i = 0; i < n; i++)
                     {
