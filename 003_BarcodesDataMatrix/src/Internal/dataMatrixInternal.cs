@@ -30,6 +30,68 @@ namespace Barcodes.DataMatrix.Internal {
 		{
 		}
 
+		/// <summary>
+		/// Clears the matrix to rows by columns light modules.
+		/// </summary>
+		public void Create(short rows, short columns)
+		{
+			m_Rows = rows;
+			m_Columns = columns;
+			m_Bits = new byte[(rows * columns + 7) / 8];
+		}
+
+		public MatrixRow this[int row]
+		{
+			get { return new MatrixRow(row, this); }
+		}
+
+		public Orientations Orientation
+		{
+			get { return m_Orientation; }
+			set { m_Orientation = value; }
+		}
+
+		// size in modules as drawn, after the rotation
+		public int Width
+		{
+			get { return (m_Orientation == Orientations.Degrees90 || m_Orientation == Orientations.Degrees270) ? m_Rows : m_Columns; }
+		}
+
+		public int Height
+		{
+			get { return (m_Orientation == Orientations.Degrees90 || m_Orientation == Orientations.Degrees270) ? m_Columns : m_Rows; }
+		}
+
+		/// <summary>
+		/// Fills the dark modules, turned clockwise by the orientation, from (x, y) with modules
+		/// of size by size.
+		/// </summary>
+		public void Paint(Graphics g, Brush brush, float x, float y, float size)
+		{
+			for (int dy = 0; dy < Height; dy++)
+				for (int dx = 0; dx < Width; dx++)
+				{
+					int r = dy, c = dx;
+					if (m_Orientation == Orientations.Degrees90)
+					{
+						r = m_Rows - 1 - dx;
+						c = dy;
+					}
+					else if (m_Orientation == Orientations.Degrees180)
+					{
+						r = m_Rows - 1 - dy;
+						c = m_Columns - 1 - dx;
+					}
+					else if (m_Orientation == Orientations.Degrees270)
+					{
+						r = dx;
+						c = m_Columns - 1 - dy;
+					}
+					if (this[r][c])
+						g.FillRectangle(brush, x + dx * size, y + dy * size, size, size);
+				}
+		}
+
 		// masks of the single bits in a byte, high bit first
 		private static readonly byte[] BitMasks = new byte[] { 128, 64, 32, 16, 8, 4, 2, 1 };
 
@@ -42,6 +104,23 @@ namespace Barcodes.DataMatrix.Internal {
 			{
 				m_RowIndex = rowIdx;
 				m_Owner = pDrawMatrix;
+			}
+
+			public bool this[int col]
+			{
+				get
+				{
+					int i = m_RowIndex * m_Owner.m_Columns + col;
+					return (m_Owner.m_Bits[i >> 3] & BitMasks[i & 7]) != 0;
+				}
+				set
+				{
+					int i = m_RowIndex * m_Owner.m_Columns + col;
+					if (value)
+						m_Owner.m_Bits[i >> 3] |= BitMasks[i & 7];
+					else
+						m_Owner.m_Bits[i >> 3] &= (byte)~BitMasks[i & 7];
+				}
 			}
 		}
 	}
@@ -74,6 +153,11 @@ namespace Barcodes.DataMatrix.Internal {
 			{
 				m_RowIndex = ridx;
 				m_Grid = pPlacement;
+			}
+
+			public int this[int col]
+			{
+				get { return m_Grid.Modules[m_RowIndex * m_Grid.Columns + col]; }
 			}
 		}
 	}
@@ -111,9 +195,9 @@ namespace Barcodes.DataMatrix.Internal {
 			m_nStructuredAppendPos = 1;
 			m_nStructuredAppendID = 1;
 			// JPEG quality starts at 100, which the control's JPEGQuality property exposes.
-			m_nQuality = 100;
+			m_nJPEGQuality = 100;
 
-			m_bFreeze = false;
+			m_bInit = false;
 			m_bDataOk = false;
 			m_bMatrixSizeOk = false;
 			m_LastError = ErrorCodes.EC_OK;
@@ -264,8 +348,8 @@ namespace Barcodes.DataMatrix.Internal {
 		private int m_nStructuredAppendID;
 		private Color m_BackColor;					// background color
 		private Color m_ForeColor;					// foreground color
-		private int m_nQuality;
-		private bool m_bFreeze;
+		internal int m_nJPEGQuality;
+		internal bool m_bInit;
 		/// <summary>
 		/// The last error is kept so a failed encode can be reported after the fact; it starts as
 		/// EC_OK.
