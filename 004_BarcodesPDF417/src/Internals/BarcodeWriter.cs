@@ -109,10 +109,10 @@ namespace Barcodes.PDF417.Internals
 			myXdimension = 3;
 			myHeightOFSegment = 0;
 			myTruncated = false;
-			// The fill (bar) colour defaults to black and the back colour to white. Note that
+			// The fill colour defaults to white and the back colour to black. Note that
 			// mySolidBrushC is built from myBackColor and mySolidBrushBC from myColorToFill.
-			myColorToFill = Color.Black;
-			myBackColor = Color.White;
+			myColorToFill = Color.White;
+			myBackColor = Color.Black;
 			myMonochrome = true;
 			myDisplayCode = false;
 			myErrorCorLev = ErrorCorrectionLevels.eclAuto;

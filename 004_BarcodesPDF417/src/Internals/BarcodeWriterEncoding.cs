@@ -107,16 +107,24 @@ namespace Barcodes.PDF417.Internals
 			set { myTransparent = value; }
 		}
 
+		/// <summary>
+		/// BackColor: the colour that fills the background, drawn with mySolidBrushBC, which the
+		/// constructor builds from myColorToFill.
+		/// </summary>
 		internal Color kf
-		{
-			get { return myBackColor; }
-			set { myBackColor = value; mySolidBrushC.Color = value; }
-		}
-
-		internal Color kg
 		{
 			get { return myColorToFill; }
 			set { myColorToFill = value; mySolidBrushBC.Color = value; }
+		}
+
+		/// <summary>
+		/// ForeColor: the bars, drawn with mySolidBrushC, which the constructor builds from
+		/// myBackColor.
+		/// </summary>
+		internal Color kg
+		{
+			get { return myBackColor; }
+			set { myBackColor = value; mySolidBrushC.Color = value; }
 		}
 
 		internal HorizontalAlignment kh
@@ -344,7 +352,7 @@ namespace Barcodes.PDF417.Internals
 		{
 			ErrorCodes ec = Prepare();
 			if (!myTransparent)
-				g.FillRectangle(mySolidBrushC, rect);
+				g.FillRectangle(mySolidBrushBC, rect);
 			if (ec != ErrorCodes.Ok)
 				return ec;
 			int q = myQuietZone ? 2 : 0, w = 2 * q;
@@ -372,7 +380,7 @@ namespace Barcodes.PDF417.Internals
 							int run = 1;
 							while (b - run >= 0 && (e >> (b - run) & 1) != 0)
 								run++;
-							g.FillRectangle(mySolidBrushBC, (float)((mod - w / 2.0) * x), y, (float)(run * x), (float)(myY2XRatio * x));
+							g.FillRectangle(mySolidBrushC, (float)((mod - w / 2.0) * x), y, (float)(run * x), (float)(myY2XRatio * x));
 							b -= run - 1;
 							mod += run - 1;
 						}
@@ -410,7 +418,7 @@ namespace Barcodes.PDF417.Internals
 		{
 			ErrorCodes ec = Render(g, rect);
 			if (ec != ErrorCodes.Ok)
-				g.DrawString(gh(ec), SystemFonts.DefaultFont, mySolidBrushBC, rect);
+				g.DrawString(gh(ec), SystemFonts.DefaultFont, mySolidBrushC, rect);
 		}
 
 		/// <summary>
