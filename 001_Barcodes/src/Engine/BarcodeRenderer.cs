@@ -224,7 +224,7 @@ namespace Barcodes.Engine
 
         /// <summary>
         /// Device pixels one unit of g covers horizontally, or vertically. Display units count as
-        /// pixels, as they are on screens and bitmaps (fk draws on printers in pixels).
+        /// pixels, as they are on screens and bitmaps (fk draws in points).
         /// </summary>
         private static double DevicePixels(Graphics g, bool vertical)
         {

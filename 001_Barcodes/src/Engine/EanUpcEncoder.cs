@@ -121,9 +121,10 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// The GS1 check digit: weights 3 and 1 alternating from the rightmost digit.
+        /// The GS1 check digit, also that of the 2 of 5 family: weights 3 and 1 alternating from
+        /// the rightmost digit.
         /// </summary>
-        private static string Mod10(string digits)
+        internal static string Mod10(string digits)
         {
             int sum = 0;
             for (int i = digits.Length - 1, w = 3; i >= 0; i--, w = 4 - w)

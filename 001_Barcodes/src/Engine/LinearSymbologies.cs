@@ -110,18 +110,17 @@ namespace Barcodes.Engine
                 return null;
             }
 
-            string check = calcCheck ? Mod10(text) : "";
+            string check = calcCheck ? EanUpcEncoder.Mod10(text) : "";
             if (itf14)
             {
-                if (text.Length == 14 && (!calcCheck || Mod10(text.Substring(0, 13)) == text.Substring(13)))
-                {
-                    check = text.Substring(13);
-                    text = text.Substring(0, 13);
-                }
-                else if (text.Length != 13 || !calcCheck)
+                string digits = EanUpcEncoder.WithCheck(text, 14, calcCheck, false);
+                if (digits == null)
                 {
                     return null;
                 }
+
+                check = digits.Substring(13);
+                text = digits.Substring(0, 13);
             }
 
             if ((text.Length + check.Length) % 2 != 0)
@@ -159,7 +158,7 @@ namespace Barcodes.Engine
                 return null;
             }
 
-            string check = calcCheck ? Mod10(text) : "";
+            string check = calcCheck ? EanUpcEncoder.Mod10(text) : "";
             p.Text = text + (showCheck ? check : "");
             AddBars(p, 6, 3, w);
             foreach (char c in text + check)
@@ -183,18 +182,7 @@ namespace Barcodes.Engine
                 return null;
             }
 
-            string check = "";
-            if (calcCheck)
-            {
-                int sum = 0;
-                foreach (char c in code)
-                {
-                    sum += Set39.IndexOf(c);
-                }
-
-                check = Set39[sum % 43].ToString();
-            }
-
+            string check = calcCheck ? Check(code, Set39, 1, 43).ToString() : "";
             string stst = showStSt ? "*" : "";
             p.Text = stst + text + (showCheck ? check : "") + stst;
             AddCharacters(p, Code39, 9, Set39, code + check, 43, 43, w);
@@ -215,10 +203,10 @@ namespace Barcodes.Engine
             string check = "";
             if (calcCheck)
             {
-                check = Mod11(text, 10);
+                check = Check(text, Set11, 10, 11).ToString();
                 if (text.Length >= 10)
                 {
-                    check += Mod11(text + check, 9);
+                    check += Check(text + check, Set11, 9, 11);
                 }
             }
 
@@ -360,8 +348,8 @@ namespace Barcodes.Engine
             }
 
             string data = code;
-            code += Mod47(code, 20);
-            code += Mod47(code, 15);
+            code += Check(code, Set93, 20, 47);
+            code += Check(code, Set93, 15, 47);
             if (showCheck)
             {
                 // The shift characters show as the standard names them.
@@ -525,45 +513,18 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// The mod 10 check digit of the 2 of 5 family: weights 3 and 1 from the rightmost digit.
+        /// A check character of Code 39, Code 11 and Code 93: the values of set weighted 1 to max
+        /// from the right, repeating, modulo mod.
         /// </summary>
-        private static string Mod10(string digits)
-        {
-            int sum = 0;
-            for (int i = digits.Length - 1, k = 3; i >= 0; i--, k = 4 - k)
-            {
-                sum += (digits[i] - '0') * k;
-            }
-
-            return ((10 - sum % 10) % 10).ToString();
-        }
-
-        /// <summary>
-        /// A Code 11 check character: weights 1 to max from the right, repeating, modulo 11.
-        /// </summary>
-        private static string Mod11(string code, int max)
+        private static char Check(string code, string set, int max, int mod)
         {
             int sum = 0;
             for (int i = code.Length - 1, k = 1; i >= 0; i--, k = k % max + 1)
             {
-                sum += Set11.IndexOf(code[i]) * k;
+                sum += set.IndexOf(code[i]) * k;
             }
 
-            return Set11[sum % 11].ToString();
-        }
-
-        /// <summary>
-        /// A Code 93 check character: weights 1 to max from the right, repeating, modulo 47.
-        /// </summary>
-        private static char Mod47(string code, int max)
-        {
-            int sum = 0;
-            for (int i = code.Length - 1, k = 1; i >= 0; i--, k = k % max + 1)
-            {
-                sum += Set93.IndexOf(code[i]) * k;
-            }
-
-            return Set93[sum % 47];
+            return set[sum % mod];
         }
     }
 }
