@@ -109,6 +109,15 @@ public class PDF417Tests
 		Assert.True(autoHeight < textHeight);
 	}
 
+	[Fact]
+	public void Auto_TextAfterByteShiftKeepsItsSubMode()
+	{
+		// The odd text before the shifted byte ends in punctuation, whose pad latches to alpha.
+		PDF417Control c = new PDF417Control();
+		c.DataToEncode = "A;<\u0001>>>>>";
+		Assert.Equal(c.DataToEncode, Save(c).Text);
+	}
+
 	[Theory]
 	[InlineData(CompactionModes.cmText, "caf\u00e9", ErrorCodes.EC_INVALIDDATAFORTEXT)]
 	[InlineData(CompactionModes.cmNumeric, "12a", ErrorCodes.EC_INVALIDDATAFORNUMERIC)]

@@ -197,7 +197,12 @@ namespace Barcodes.PDF417.Internals
 				v.Add(SubModes[mySubMode].IndexOf(c));
 			}
 			if (v.Count % 2 != 0)
+			{
+				// The pad 29 is a shift, but in punctuation the latch to alpha.
 				v.Add(29);
+				if (mySubMode == 3)
+					mySubMode = 0;
+			}
 			for (int i = 0; i < v.Count; i += 2)
 				Add(cws, (int)v[i] * 30 + (int)v[i + 1]);
 		}
