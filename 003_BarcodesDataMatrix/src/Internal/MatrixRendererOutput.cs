@@ -78,7 +78,14 @@ namespace Barcodes.DataMatrix.Internal {
 			ErrorCodes ec = CheckSize(cx, cy);
 			if (ec != ErrorCodes.EC_OK)
 				return ec;
-			bmp = new Bitmap(cx, cy);
+			try
+			{
+				bmp = new Bitmap(cx, cy);
+			}
+			catch (Exception)
+			{
+				return ErrorCodes.EC_FAIL;		// too large for GDI+
+			}
 			using (Graphics g = Graphics.FromImage(bmp))
 				Draw(g, new Rectangle(0, 0, cx, cy), true);
 			return ErrorCodes.EC_OK;
