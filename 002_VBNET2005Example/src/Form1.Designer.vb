@@ -123,7 +123,7 @@ Partial Class Form1
         '
         Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBox3.FormattingEnabled = True
-        Me.ComboBox3.Items.AddRange(New Object() {"Left", "Right", "Center", "EAN1", "EAN2", "EAN3"})
+        Me.ComboBox3.Items.AddRange(New Object() {"Left", "Right", "Center", "Full", "EAN1", "EAN2", "EAN3"})
         Me.ComboBox3.Location = New System.Drawing.Point(94, 233)
         Me.ComboBox3.MaxDropDownItems = 12
         Me.ComboBox3.Name = "ComboBox3"

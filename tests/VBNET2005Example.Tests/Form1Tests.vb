@@ -58,6 +58,16 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub TextAlignmentListPicksEachLayout()
+        Using form As New Form1()
+            form.Show()
+            Dim list As ComboBox = Find(Of ComboBox)(form, "ComboBox3")
+            list.SelectedItem = "EAN3"
+            Assert.Equal(Global.Barcodes.Barcode.TextAlignment.TxtEAN3, Find(Of Global.Barcodes.Barcode.BarcodeControl)(form, "BarcodeControl1").TextAlign)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DirectPrintingDrawsTheTypedCode39()
         Using form As New Form1()
             form.Show()
