@@ -23,9 +23,9 @@ public class DataMatrixTests
 		return reader.Decode(bmp);
 	}
 
-	static Result Save(DataMatrixControl dm, int cx = 300, int cy = 300)
+	static Result Save(DataMatrixControl dm, int cx = 300, int cy = 300, string ext = ".png")
 	{
-		string file = Path.Combine(Path.GetTempPath(), "dm_" + Guid.NewGuid().ToString("N") + ".png");
+		string file = Path.Combine(Path.GetTempPath(), "dm_" + Guid.NewGuid().ToString("N") + ext);
 		try
 		{
 			Assert.Equal(ErrorCodes.EC_OK, dm.SaveToImageFile(cx, cy, file, 96, Dimensions.dmPixels));
@@ -51,17 +51,35 @@ public class DataMatrixTests
 	}
 
 	[Fact]
-	public void DrawsToSizeOnGraphics()
+	public void DrawsToSizeOnGraphicsInAnyPageUnit()
 	{
 		using (var bmp = new Bitmap(250, 250))
 		{
+			bmp.SetResolution(254, 254);		// 10 pixels a millimetre
 			using (var g = Graphics.FromImage(bmp))
 			{
-				g.Clear(Color.White);
-				Assert.Equal(ErrorCodes.EC_OK, Control("ON GRAPHICS").DrawMatrixToSize(20, 20, 200, 200, Dimensions.dmPixels, g));
+				g.Clear(Color.Gray);
+				g.PageUnit = GraphicsUnit.Millimeter;
+				Assert.Equal(ErrorCodes.EC_OK, Control("ON GRAPHICS").DrawMatrixToSize(2, 2, 20, 20, Dimensions.Millimeters, g));
+				Assert.Equal(GraphicsUnit.Millimeter, g.PageUnit);
 			}
 			Assert.Equal("ON GRAPHICS", Decode(bmp).Text);
+			Assert.Equal(new[] { Color.Gray, Color.White, Color.White, Color.Gray }.Select(c => c.ToArgb()),
+				new[] { bmp.GetPixel(19, 19), bmp.GetPixel(20, 20), bmp.GetPixel(219, 219), bmp.GetPixel(220, 220) }.Select(c => c.ToArgb()));
 		}
+	}
+
+	[Fact]
+	public void TransparentSymbolKeepsAlphaOnlyInPng()
+	{
+		var dm = Control("SEE THROUGH");
+		dm.Transparent = true;
+		Assert.Equal("SEE THROUGH", Save(dm, ext: ".jpg").Text);
+		Assert.Equal("SEE THROUGH", Save(dm, ext: ".bmp").Text);
+		Assert.Equal(ErrorCodes.EC_OK, dm.SaveToImageFile(300, 300, "dm_alpha.png", 96, Dimensions.dmPixels));
+		using (var bmp = new Bitmap("dm_alpha.png"))
+			Assert.Equal(0, bmp.GetPixel(0, 0).A);
+		File.Delete("dm_alpha.png");
 	}
 
 	[Fact]
@@ -160,12 +178,6 @@ public class DataMatrixTests
 	}
 
 	[Fact]
-	public void CharactersAbove255KeepTheirLowByte()
-	{
-		Assert.Equal("A", Save(Control("\u0141", EncodingModes.Ascii)).Text);
-	}
-
-	[Fact]
 	public void FreezeEncodeAndBeginInitHoldEncodingBack()
 	{
 		var dm = Control("1");
@@ -193,6 +205,11 @@ public class DataMatrixTests
 		var dm = Control("lower case", EncodingModes.eEDIFACT);
 		Assert.Equal(ErrorCodes.EC_INVALIDDATATOENCODE, SaveError(dm));
 		Assert.False(dm.IsDataToEncodeOk);
+		dm = Control("Price 5\u20ac");		// no mode holds characters above 255
+		File.Delete("euro.png");
+		Assert.Equal(ErrorCodes.EC_INVALIDDATATOENCODE, SaveError(dm, 300, "euro.png"));
+		Assert.False(dm.IsDataToEncodeOk);
+		Assert.False(File.Exists("euro.png"));
 	}
 
 	[Fact]

@@ -1,6 +1,7 @@
 using System;
 using System.Drawing;
 using System.IO;
+using System.Linq;
 using Barcodes.PDF417;
 using Xunit;
 using ZXing;
@@ -52,20 +53,34 @@ public class PDF417Tests
 	}
 
 	[Fact]
-	public void DrawPDF417ToSize_DrawsOnGraphics()
+	public void DrawPDF417ToSize_DrawsOnGraphicsInAnyPageUnit()
 	{
 		PDF417Control c = new PDF417Control();
 		c.DataToEncode = "Drawn";
 		using (Bitmap bmp = new Bitmap(700, 500))
 		{
+			bmp.SetResolution(254, 254);		// 10 pixels a millimetre
 			using (Graphics g = Graphics.FromImage(bmp))
 			{
-				g.Clear(Color.White);
-				Assert.Equal(ErrorCodes.Ok, c.DrawPDF417ToSize(50, 50, 600, 400, Dimensions.dmPixels, g));
+				g.Clear(Color.Gray);
+				g.PageUnit = GraphicsUnit.Millimeter;
+				Assert.Equal(ErrorCodes.Ok, c.DrawPDF417ToSize(5, 5, 60, 40, Dimensions.Millimeters, g));
+				Assert.Equal(GraphicsUnit.Millimeter, g.PageUnit);
 			}
 			Assert.Equal("Drawn", Read(bmp).Text);
-			Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(20, 20).ToArgb());
+			Assert.Equal(new[] { Color.Gray, Color.White, Color.White, Color.Gray }.Select(x => x.ToArgb()),
+				new[] { bmp.GetPixel(49, 49), bmp.GetPixel(50, 50), bmp.GetPixel(649, 449), bmp.GetPixel(650, 450) }.Select(x => x.ToArgb()));
 		}
+	}
+
+	[Fact]
+	public void SaveToImageFile_TransparentGetsWhiteWithoutAlpha()
+	{
+		PDF417Control c = new PDF417Control();
+		c.DataToEncode = "See through";
+		c.Transparent = true;
+		Assert.Equal("See through", Save(c, 900, ".jpg").Text);
+		Assert.Equal("See through", Save(c, 900, ".gif").Text);
 	}
 
 	[Fact]

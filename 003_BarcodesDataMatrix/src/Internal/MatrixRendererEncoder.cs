@@ -151,10 +151,13 @@ namespace Barcodes.DataMatrix.Internal {
 				return ErrorCodes.EC_INVALIDARG;
 			if (m_DataToEncode == null)
 				return ErrorCodes.EC_INVALIDDATATOENCODE;
-			// characters above 255 are encoded as their low byte
 			byte[] data = new byte[m_DataToEncode.Length];
 			for (int i = 0; i < data.Length; i++)
+			{
+				if (m_DataToEncode[i] > 255)
+					return ErrorCodes.EC_INVALIDDATATOENCODE;
 				data[i] = (byte)m_DataToEncode[i];
+			}
 
 			// fAuto takes the first table row that holds the data, otherwise only the preferred row is tried;
 			// eAuto takes the shortest stream of all modes

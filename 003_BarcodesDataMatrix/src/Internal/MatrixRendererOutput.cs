@@ -72,7 +72,10 @@ namespace Barcodes.DataMatrix.Internal {
 			return (int)Math.Round(v);
 		}
 
-		private ErrorCodes Render(int cx, int cy, out Bitmap bmp)
+		/// <summary>
+		/// The drawing on a cx by cy bitmap; a transparent one gets white behind it unless keepAlpha.
+		/// </summary>
+		private ErrorCodes Render(int cx, int cy, bool keepAlpha, out Bitmap bmp)
 		{
 			bmp = null;
 			ErrorCodes ec = CheckSize(cx, cy);
@@ -87,7 +90,11 @@ namespace Barcodes.DataMatrix.Internal {
 				return ErrorCodes.EC_FAIL;		// too large for GDI+
 			}
 			using (Graphics g = Graphics.FromImage(bmp))
+			{
+				if (m_bTransparent && !keepAlpha)
+					g.Clear(Color.White);
 				Draw(g, new Rectangle(0, 0, cx, cy), true);
+			}
 			return ErrorCodes.EC_OK;
 		}
 
@@ -102,7 +109,7 @@ namespace Barcodes.DataMatrix.Internal {
 			if (format == null || lRes <= 0)
 				return ErrorCodes.EC_INVALIDARG;
 			Bitmap bmp;
-			ErrorCodes ec = Render(Round(ToPixels(cx, dm, lRes)), Round(ToPixels(cy, dm, lRes)), out bmp);
+			ErrorCodes ec = Render(Round(ToPixels(cx, dm, lRes)), Round(ToPixels(cy, dm, lRes)), format == ImageFormat.Png, out bmp);
 			if (ec != ErrorCodes.EC_OK)
 				return ec;
 			try
@@ -134,7 +141,7 @@ namespace Barcodes.DataMatrix.Internal {
 		public ErrorCodes CopyToClipboard(int cx, int cy)
 		{
 			Bitmap bmp;
-			ErrorCodes ec = Render(cx, cy, out bmp);
+			ErrorCodes ec = Render(cx, cy, false, out bmp);
 			if (ec != ErrorCodes.EC_OK)
 				return ec;
 			try
@@ -168,7 +175,8 @@ namespace Barcodes.DataMatrix.Internal {
 		}
 
 		/// <summary>
-		/// Draws into the rectangle x, y, cx, cy given in dm units at the resolution of gr.
+		/// Draws into the rectangle x, y, cx, cy given in dm units at the resolution of gr, in pixels
+		/// whatever the page unit of gr, which is restored afterwards.
 		/// </summary>
 		public ErrorCodes DrawMatrixToSize(double x, double y, double cx, double cy, Dimensions dm, Graphics gr)
 		{
@@ -177,8 +185,21 @@ namespace Barcodes.DataMatrix.Internal {
 			Rectangle rect = new Rectangle(Round(ToPixels(x, dm, gr.DpiX)), Round(ToPixels(y, dm, gr.DpiY)),
 				Round(ToPixels(cx, dm, gr.DpiX)), Round(ToPixels(cy, dm, gr.DpiY)));
 			ErrorCodes ec = CheckSize(rect.Width, rect.Height);
-			if (ec == ErrorCodes.EC_OK)
+			if (ec != ErrorCodes.EC_OK)
+				return ec;
+			GraphicsUnit unit = gr.PageUnit;
+			float scale = gr.PageScale;
+			try
+			{
+				gr.PageUnit = GraphicsUnit.Pixel;
+				gr.PageScale = 1;
 				Draw(gr, rect, true);
+			}
+			finally
+			{
+				gr.PageUnit = unit;
+				gr.PageScale = scale;
+			}
 			return ec;
 		}
 

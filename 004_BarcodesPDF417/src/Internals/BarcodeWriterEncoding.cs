@@ -346,11 +346,14 @@ namespace Barcodes.PDF417.Internals
 
 		/// <summary>
 		/// Draws the symbol into rect, as large as whole pixels per module allow, rotated and
-		/// aligned as set, on the back colour unless transparent.
+		/// aligned as set, on the back colour unless transparent. A bitmap that loses its alpha
+		/// (keepAlpha false) gets white behind a transparent symbol.
 		/// </summary>
-		private ErrorCodes Render(Graphics g, RectangleF rect)
+		private ErrorCodes Render(Graphics g, RectangleF rect, bool keepAlpha = true)
 		{
 			ErrorCodes ec = Prepare();
+			if (myTransparent && !keepAlpha)
+				g.Clear(Color.White);
 			if (!myTransparent)
 				g.FillRectangle(mySolidBrushBC, rect);
 			if (ec != ErrorCodes.Ok)
@@ -440,7 +443,7 @@ namespace Barcodes.PDF417.Internals
 					bmp.SetResolution(lRes, lRes);
 					ErrorCodes ec;
 					using (Graphics g = Graphics.FromImage(bmp))
-						ec = Render(g, new RectangleF(0, 0, w, h));
+						ec = Render(g, new RectangleF(0, 0, w, h), format == ImageFormat.Png);
 					if (ec != ErrorCodes.Ok)
 						return ec;
 					if (format != ImageFormat.Jpeg)
@@ -475,7 +478,7 @@ namespace Barcodes.PDF417.Internals
 				Bitmap bmp = new Bitmap(cx, cy);
 				ErrorCodes ec;
 				using (Graphics g = Graphics.FromImage(bmp))
-					ec = Render(g, new RectangleF(0, 0, cx, cy));
+					ec = Render(g, new RectangleF(0, 0, cx, cy), false);
 				if (ec != ErrorCodes.Ok)
 					return ec;
 				System.Windows.Forms.Clipboard.SetImage(bmp);
@@ -504,14 +507,27 @@ namespace Barcodes.PDF417.Internals
 		}
 
 		/// <summary>
-		/// Draws the symbol into the area at x, y of size cx by cy, in dm units of the device.
+		/// Draws the symbol into the area at x, y of size cx by cy, in dm units of the device. It draws
+		/// in pixels whatever the page unit of gr, which is restored afterwards.
 		/// </summary>
 		internal ErrorCodes ga(double x, double y, double cx, double cy, Dimensions dm, Graphics gr)
 		{
 			if (gr == null || cx <= 0 || cy <= 0)
 				return ErrorCodes.EC_INVALIDARG;
-			return Render(gr, new RectangleF((float)(Inches(x, dm, gr.DpiX) * gr.DpiX), (float)(Inches(y, dm, gr.DpiY) * gr.DpiY),
-				(float)(Inches(cx, dm, gr.DpiX) * gr.DpiX), (float)(Inches(cy, dm, gr.DpiY) * gr.DpiY)));
+			GraphicsUnit unit = gr.PageUnit;
+			float scale = gr.PageScale;
+			try
+			{
+				gr.PageUnit = GraphicsUnit.Pixel;
+				gr.PageScale = 1;
+				return Render(gr, new RectangleF((float)(Inches(x, dm, gr.DpiX) * gr.DpiX), (float)(Inches(y, dm, gr.DpiY) * gr.DpiY),
+					(float)(Inches(cx, dm, gr.DpiX) * gr.DpiX), (float)(Inches(cy, dm, gr.DpiY) * gr.DpiY)));
+			}
+			finally
+			{
+				gr.PageUnit = unit;
+				gr.PageScale = scale;
+			}
 		}
 
 		/// <summary>
