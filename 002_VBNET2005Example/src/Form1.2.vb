@@ -43,14 +43,18 @@ Partial Public Class Form1
     Private Sub Print_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Print.Click
         ' The dialog is bound to PD, so the printer picked here is the one PD.Print uses.
         If (PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK) Then
-            PD.Print()
+            Try
+                PD.Print()
+            Catch ex As System.Exception
+                MessageBox.Show(ex.Message)
+            End Try
         End If
 
     End Sub
 
     ''' <summary>
     ''' Runs before any PrintPage, so the typed text is copied and checked first. A throw here ends
-    ''' the job with nothing printed and propagates out of PD.Print in Print_Click.
+    ''' the job with nothing printed; Print_Click shows its message.
     ''' </summary>
     Private Sub PD_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PD.BeginPrint
         aCode.BarcodeString = TextBox1.Text

@@ -96,6 +96,7 @@ Partial Public Class Form1
         ' This draws straight onto the form surface. A repaint does not redraw it, so covering the
         ' form erases it.
         BarcodeControl1.DrawBarcodeToSize(300, 5, 250, 100, Dimensions.dmPixels, formGraphics)
+        formGraphics.Dispose()
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click

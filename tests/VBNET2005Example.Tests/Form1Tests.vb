@@ -107,6 +107,35 @@ Public Class Form1Tests
             code.Encoding = Barcode.Encodings.UPC_A
             text.Text = "03600029145"
             beginPrint.Invoke(form, New Object() {Nothing, New PrintEventArgs()})
+
+            ' Print, its dialog confirmed: the refusal is shown in a message box, not thrown
+            code.Encoding = Barcode.Encodings.Code_39
+            text.Text = "lower"
+            Dim shown As New List(Of String)
+            Dim answer As New Timer()
+            answer.Interval = 200
+            AddHandler answer.Tick, Sub()
+                                        For Each open As Form In Application.OpenForms
+                                            If open Is form OrElse shown.Contains(open.GetType().Name) Then Continue For
+                                            shown.Add(open.GetType().Name)
+                                            Dim ok As Button = FindOk(open)
+                                            If ok Is Nothing Then open.Close() Else ok.PerformClick()
+                                            Exit For
+                                        Next
+                                    End Sub
+            answer.Start()
+            Find(Of Button)(form, "Print").PerformClick()
+            answer.Stop()
+            Assert.Contains("MessageBoxForm", shown)
         End Using
     End Sub
+
+    Private Shared Function FindOk(ByVal parent As Control) As Button
+        For Each child As Control In parent.Controls
+            If TypeOf child Is Button AndAlso child.Text = "OK" Then Return CType(child, Button)
+            Dim inner As Button = FindOk(child)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
 End Class
