@@ -336,12 +336,12 @@ namespace Barcodes.DataMatrix
 				{
 					// to resize...
 					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					// The changed event fires before the new value is stored, so a handler that
-					// reads DataToEncode still sees the old text.
-					OnDataToEncodeChanged();
+					// The changed event fires after the new value is stored, so a handler that
+					// reads DataToEncode sees the new text.
 					// An equal string exits early through the inequality check, so setting the
 					// same text raises no events and does not repaint.
 					this.m_Instance.DataToEncode = value;
+					OnDataToEncodeChanged();
 					base.Invalidate();
 					// MatrixFormatChanged is raised after the new value is stored and only when
 					// the resolved format differs, so handlers of that event see the new size.
@@ -367,10 +367,10 @@ namespace Barcodes.DataMatrix
 				{
 					// to resize...
 					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					// As with the other setters, the changed event runs before the stored value is
+					// As with the other setters, the changed event runs after the stored value is
 					// updated.
-					OnPreferredFormatChanged();
 					this.m_Instance.PreferredFormat = value;
+					OnPreferredFormatChanged();
 					base.Invalidate();
 					if (old != this.m_Instance.FullMatrixFormat)
 						OnMatrixFormatChanged();
@@ -394,8 +394,8 @@ namespace Barcodes.DataMatrix
 				{
 					// to resize...
 					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					OnEncodingModeChanged();
 					this.m_Instance.EncodingMode = value;
+					OnEncodingModeChanged();
 					base.Invalidate();
 					if (old != this.m_Instance.FullMatrixFormat)
 						OnMatrixFormatChanged();
@@ -419,8 +419,8 @@ namespace Barcodes.DataMatrix
 				{
 					// Orientation only changes how the symbol is drawn, so there is no format
 					// comparison here.
-					OnOrientationChanged();
 					this.m_Instance.Orientation = value;
+					OnOrientationChanged();
 					base.Invalidate();
 				}
 			}
@@ -441,8 +441,8 @@ namespace Barcodes.DataMatrix
 				if (this.m_Instance.Transparent != value)
 				{
 					// Transparency only affects drawing, so the resolved format is not compared.
-					OnTransparentChanged();
 					this.m_Instance.Transparent = value;
+					OnTransparentChanged();
 					base.Invalidate();
 				}
 			}
@@ -464,8 +464,8 @@ namespace Barcodes.DataMatrix
 				{
 					// The quiet zone affects only the margin around the symbol, not the resolved
 					// format.
-					OnQuietZoneChanged();
 					this.m_Instance.IncludeQuietZones = value;
+					OnQuietZoneChanged();
 					base.Invalidate();
 				}
 			}
@@ -486,8 +486,8 @@ namespace Barcodes.DataMatrix
 			{
 				if (this.m_Instance.AlignmentHorizontal != value)
 				{
-					OnAlignHChanged();
 					this.m_Instance.AlignmentHorizontal = value;
+					OnAlignHChanged();
 					base.Invalidate();
 				}
 			}
@@ -508,8 +508,8 @@ namespace Barcodes.DataMatrix
 			{
 				if (this.m_Instance.AlignmentVertical != value)
 				{
-					OnAlignVChanged();
 					this.m_Instance.AlignmentVertical = value;
+					OnAlignVChanged();
 					base.Invalidate();
 				}
 			}
@@ -531,8 +531,8 @@ namespace Barcodes.DataMatrix
 				{
 					// to resize...
 					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					OnStructuredAppendChanged();
 					this.m_Instance.StructuredAppend = value;
+					OnStructuredAppendChanged();
 					base.Invalidate();
 					if (old != this.m_Instance.FullMatrixFormat)
 						OnMatrixFormatChanged();
@@ -558,8 +558,8 @@ namespace Barcodes.DataMatrix
 					PreferredFormats old = this.m_Instance.FullMatrixFormat;
 					// Every structured append parameter goes through the same before and after
 					// format comparison, as the header can affect the capacity.
-					OnStructuredAppendPosChanged();
 					this.m_Instance.StructuredAppendPos = value;
+					OnStructuredAppendPosChanged();
 					base.Invalidate();
 					if (old != this.m_Instance.FullMatrixFormat)
 						OnMatrixFormatChanged();
@@ -583,8 +583,8 @@ namespace Barcodes.DataMatrix
 				{
 					// to resize...
 					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					OnStructuredAppendTotalChanged();
 					this.m_Instance.StructuredAppendTotal = value;
+					OnStructuredAppendTotalChanged();
 					base.Invalidate();
 					if (old != this.m_Instance.FullMatrixFormat)
 						OnMatrixFormatChanged();
@@ -608,8 +608,8 @@ namespace Barcodes.DataMatrix
 				{
 					// to resize...
 					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					OnStructuredAppendIDChanged();
 					this.m_Instance.StructuredAppendID = value;
+					OnStructuredAppendIDChanged();
 					base.Invalidate();
 					if (old != this.m_Instance.FullMatrixFormat)
 						OnMatrixFormatChanged();
@@ -633,8 +633,8 @@ namespace Barcodes.DataMatrix
 				{
 					// The size in modules changes only the margin, so the format is not rechecked
 					// here.
-					OnQuietZoneSizeChanged();
 					this.m_Instance.QuietZoneModules = value;
+					OnQuietZoneSizeChanged();
 					base.Invalidate();
 				}
 			}
@@ -738,8 +738,8 @@ namespace Barcodes.DataMatrix
 				// This reads the same flag that BeginInit and EndInit set.
 				if (this.m_Instance.m_bInit != value)
 				{
-					OnFreezeEncodeChanged();
 					this.m_Instance.m_bInit = value;
+					OnFreezeEncodeChanged();
 					// The control repaints only when unfrozen; while frozen, changes are held back
 					// and no invalidate is needed.
 					if (value == false)
@@ -764,8 +764,8 @@ namespace Barcodes.DataMatrix
 				// quality only affects saved images and not the on-screen paint.
 				if (this.m_Instance.m_nJPEGQuality != value)
 				{
-					OnJPEGQualityChanged();
 					this.m_Instance.m_nJPEGQuality = value;
+					OnJPEGQualityChanged();
 				}
 			}
 		}

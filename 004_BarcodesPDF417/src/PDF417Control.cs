@@ -691,11 +691,11 @@ namespace Barcodes.PDF417
 				// no repaint. For strings this compares content, not references.
 				if (this.writer.jv != value)
 				{
-					// The event fires before the new text is stored, so a handler that reads
-					// DataToEncode still sees the previous value. Every setter in this class
-					// except BackColor and ForeColor follows the same raise-then-store order.
-					this.OnDataToEncodeChanged();
+					// The event fires after the new text is stored, so a handler that reads
+					// DataToEncode sees the new value. Every setter in this class
+					// except BackColor and ForeColor follows the same store-then-raise order.
 					this.writer.jv = value;
+					this.OnDataToEncodeChanged();
 					Invalidate();
 				}
 			}
@@ -720,8 +720,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.jw != value)
 				{
-					this.OnCompactionModeChanged();
 					this.writer.jw = value;
+					this.OnCompactionModeChanged();
 					Invalidate();
 				}
 			}
@@ -746,8 +746,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.jx != value)
 				{
-					this.OnErrorCorrectionLevelChanged();
 					this.writer.jx = value;
+					this.OnErrorCorrectionLevelChanged();
 					Invalidate();
 				}
 			}
@@ -774,8 +774,8 @@ namespace Barcodes.PDF417
 				// columns.
 				if (this.writer.jy != value)
 				{
-					this.OnDataColumnsChanged();
 					this.writer.jy = value;
+					this.OnDataColumnsChanged();
 					Invalidate();
 				}
 			}
@@ -801,8 +801,8 @@ namespace Barcodes.PDF417
 				// Rows are not checked against DataColumns here; the pair is stored separately.
 				if (this.writer.jz != value)
 				{
-					this.OnDataRowsChanged();
 					this.writer.jz = value;
+					this.OnDataRowsChanged();
 					Invalidate();
 				}
 			}
@@ -827,8 +827,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.ka != value)
 				{
-					this.OnCompactPDFChanged();
 					this.writer.ka = value;
+					this.OnCompactPDFChanged();
 					Invalidate();
 				}
 			}
@@ -852,8 +852,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.kb != value)
 				{
-					this.OnQuietZoneChanged();
 					this.writer.kb = value;
+					this.OnQuietZoneChanged();
 					Invalidate();
 				}
 			}
@@ -879,8 +879,8 @@ namespace Barcodes.PDF417
 				// still counts as a change and raises the event.
 				if (this.writer.kc != value)
 				{
-					this.OnY2XRatioChanged();
 					this.writer.kc = value;
+					this.OnY2XRatioChanged();
 					Invalidate();
 				}
 			}
@@ -904,8 +904,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.kd != value)
 				{
-					this.OnOrientationChanged();
 					this.writer.kd = value;
+					this.OnOrientationChanged();
 					Invalidate();
 				}
 			}
@@ -930,8 +930,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.ke != value)
 				{
-					this.OnTransparentChanged();
 					this.writer.ke = value;
+					this.OnTransparentChanged();
 					Invalidate();
 				}
 			}
@@ -1014,8 +1014,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.kh != value)
 				{
-					this.OnAlignHChanged();
 					this.writer.kh = value;
+					this.OnAlignHChanged();
 					Invalidate();
 				}
 			}
@@ -1040,8 +1040,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.ki != value)
 				{
-					this.OnAlignVChanged();
 					this.writer.ki = value;
+					this.OnAlignVChanged();
 					Invalidate();
 				}
 			}
@@ -1068,8 +1068,8 @@ namespace Barcodes.PDF417
 				{
 					// Switching macro mode raises its event and repaints like any other setting.
 					// The macro fields below are kept whether or not this flag is on.
-					this.OnMacroPDFChanged();
 					this.writer.kj = value;
+					this.OnMacroPDFChanged();
 					Invalidate();
 				}
 			}
@@ -1095,8 +1095,8 @@ namespace Barcodes.PDF417
 				if (this.writer.kk != value)
 				{
 					// Any int is passed through; this setter does no range checking of its own.
-					this.OnMacroPDFSegmentCountChanged();
 					this.writer.kk = value;
+					this.OnMacroPDFSegmentCountChanged();
 					Invalidate();
 				}
 			}
@@ -1123,8 +1123,8 @@ namespace Barcodes.PDF417
 				{
 					// Stored without checking it against MacroPDFSegmentCount. Any consistency
 					// between the two is left to the writer.
-					this.OnMacroPDFSegmentIdxChanged();
 					this.writer.kl = value;
+					this.OnMacroPDFSegmentIdxChanged();
 					Invalidate();
 				}
 			}
@@ -1149,8 +1149,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.km != value)
 				{
-					this.OnMacroPDFFileIDChanged();
 					this.writer.km = value;
+					this.OnMacroPDFFileIDChanged();
 					Invalidate();
 				}
 			}
@@ -1175,8 +1175,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.kn != value)
 				{
-					this.OnMacroPDFFileNameChanged();
 					this.writer.kn = value;
+					this.OnMacroPDFFileNameChanged();
 					Invalidate();
 				}
 			}
@@ -1201,8 +1201,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.ko != value)
 				{
-					this.OnMacroPDFTimeStampChanged();
 					this.writer.ko = value;
+					this.OnMacroPDFTimeStampChanged();
 					Invalidate();
 				}
 			}
@@ -1227,8 +1227,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.kp != value)
 				{
-					this.OnMacroPDFSenderChanged();
 					this.writer.kp = value;
+					this.OnMacroPDFSenderChanged();
 					Invalidate();
 				}
 			}
@@ -1253,8 +1253,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.kq != value)
 				{
-					this.OnMacroPDFAddresseeChanged();
 					this.writer.kq = value;
+					this.OnMacroPDFAddresseeChanged();
 					Invalidate();
 				}
 			}
@@ -1281,8 +1281,8 @@ namespace Barcodes.PDF417
 				{
 					// Accepted as is, including zero or negative values; validation, if any,
 					// belongs to the writer.
-					this.OnMacroPDFFileSizeChanged();
 					this.writer.kr = value;
+					this.OnMacroPDFFileSizeChanged();
 					Invalidate();
 				}
 			}
@@ -1307,8 +1307,8 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.ks != value)
 				{
-					this.OnMacroPDFChecksumChanged();
 					this.writer.ks = value;
+					this.OnMacroPDFChecksumChanged();
 					Invalidate();
 				}
 			}
@@ -1333,10 +1333,10 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.kt != value)
 				{
-					this.OnJPEGQualityChanged();
 					// No Invalidate here. This value does not change the symbol drawn on screen,
 					// so a change needs no repaint.
 					this.writer.kt = value;
+					this.OnJPEGQualityChanged();
 				}
 			}
 		}
@@ -1362,10 +1362,10 @@ namespace Barcodes.PDF417
 			{
 				if (this.writer.ku != value)
 				{
-					// Raised before the flag is stored, like the other setters, so handlers still
-					// see the old freeze state.
-					this.OnFreezeEncodeChanged();
+					// Raised after the flag is stored, like the other setters, so handlers
+					// see the new freeze state.
 					this.writer.ku = value;
+					this.OnFreezeEncodeChanged();
 					// Only turning freeze off triggers a repaint. Turning it on just stores the
 					// flag, so whatever was last painted stays on screen until something else
 					// invalidates the control.

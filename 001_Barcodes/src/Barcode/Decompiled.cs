@@ -110,7 +110,7 @@ namespace Barcodes.Barcode
         }
 
         /// <summary>
-        /// Does nothing when no handler is attached. It is raised before the new value is stored.
+        /// Does nothing when no handler is attached. It is raised after the new value is stored.
         /// </summary>
         virtual protected void OnBarTextChanged()
         {
@@ -630,10 +630,9 @@ namespace Barcodes.Barcode
                 // change.
                 if (this.engine.fg().ue != value)
                 {
-                    // Raised before assignment. A handler that reads BarText here still sees the
-                    // previous text.
-                    this.OnBarTextChanged();
+                    // Raised after assignment, so a handler that reads BarText sees the new text.
                     this.engine.fg().ue = value;
+                    this.OnBarTextChanged();
                     this.Invalidate();
                 }
             }
@@ -654,8 +653,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uf != value)
                 {
-                    this.OnBarTypeChanged();
                     this.engine.ud = value;
+                    this.OnBarTypeChanged();
                     this.Invalidate();
                 }
             }
@@ -672,8 +671,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().ug != value)
                 {
-                    this.OnOrientationChanged();
                     this.engine.fg().ug = value;
+                    this.OnOrientationChanged();
                     this.Invalidate();
                 }
             }
@@ -690,8 +689,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uh != value)
                 {
-                    this.OnBarAlignChanged();
                     this.engine.fg().uh = value;
+                    this.OnBarAlignChanged();
                     this.Invalidate();
                 }
             }
@@ -708,8 +707,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().ui != value)
                 {
-                    this.OnCalcCheckChanged();
                     this.engine.fg().ui = value;
+                    this.OnCalcCheckChanged();
                     this.Invalidate();
                 }
             }
@@ -726,8 +725,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uj != value)
                 {
-                    this.OnCode128CharSetChanged();
                     this.engine.fg().uj = value;
+                    this.OnCode128CharSetChanged();
                     this.Invalidate();
                 }
             }
@@ -787,8 +786,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().um != value)
                 {
-                    this.OnTextColorChanged();
                     this.engine.fg().um = value;
+                    this.OnTextColorChanged();
                     this.Invalidate();
                 }
             }
@@ -827,8 +826,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uo != value)
                 {
-                    this.OnTransparentChanged();
                     this.engine.fg().uo = value;
+                    this.OnTransparentChanged();
                     this.Invalidate();
                 }
             }
@@ -845,8 +844,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().up != value)
                 {
-                    this.OnTextAlignChanged();
                     this.engine.fg().up = value;
+                    this.OnTextAlignChanged();
                     this.Invalidate();
                 }
             }
@@ -863,8 +862,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uq != value)
                 {
-                    this.OnShowCheckChanged();
                     this.engine.fg().uq = value;
+                    this.OnShowCheckChanged();
                     this.Invalidate();
                 }
             }
@@ -881,8 +880,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().ur != value)
                 {
-                    this.OnShowGuardChanged();
                     this.engine.fg().ur = value;
+                    this.OnShowGuardChanged();
                     this.Invalidate();
                 }
             }
@@ -899,8 +898,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().us != value)
                 {
-                    this.OnShowStStChanged();
                     this.engine.fg().us = value;
+                    this.OnShowStStChanged();
                     this.Invalidate();
                 }
             }
@@ -917,8 +916,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().ut != value)
                 {
-                    this.OnShowTextChanged();
                     this.engine.fg().ut = value;
+                    this.OnShowTextChanged();
                     this.Invalidate();
                 }
             }
@@ -935,8 +934,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uu != value)
                 {
-                    this.OnTextBottomTopChanged();
                     this.engine.fg().uu = value;
+                    this.OnTextBottomTopChanged();
                     this.Invalidate();
                 }
             }
@@ -953,8 +952,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uv != value)
                 {
-                    this.OnTxtFullIndentsChanged();
                     this.engine.fg().uv = value;
+                    this.OnTxtFullIndentsChanged();
                     this.Invalidate();
                 }
             }
@@ -971,8 +970,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uw != value)
                 {
-                    this.OnShowQuietZoneChanged();
                     this.engine.fg().uw = value;
+                    this.OnShowQuietZoneChanged();
                     this.Invalidate();
                 }
             }
@@ -989,8 +988,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().ux != value)
                 {
-                    this.OnNonPrintingToTxtChanged();
                     this.engine.fg().ux = value;
+                    this.OnNonPrintingToTxtChanged();
                     this.Invalidate();
                 }
             }
@@ -1011,8 +1010,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().uy != value)
                 {
-                    this.OnJpegQualityChanged();
                     this.engine.fg().uy = value;
+                    this.OnJpegQualityChanged();
                 }
             }
         }
@@ -1056,8 +1055,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().vc != value)
                 {
-                    this.OnBarWidthReductionChanged();
                     this.engine.fg().vc = value;
+                    this.OnBarWidthReductionChanged();
                     this.Invalidate();
                 }
             }
@@ -1078,8 +1077,8 @@ namespace Barcodes.Barcode
             {
                 if (this.engine.fg().vd != value)
                 {
-                    this.OnWide2NarrowRatioChanged();
                     this.engine.fg().vd = value;
+                    this.OnWide2NarrowRatioChanged();
                     this.Invalidate();
                 }
             }
