@@ -6,6 +6,9 @@ using System.Windows.Forms;
 using Barcodes.Barcode;
 using Xunit;
 
+// Mono's Windows Forms clipboard and X11 connection are not safe from several threads at once.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace Barcodes.Tests
 {
     public class BarcodeEngineTests
