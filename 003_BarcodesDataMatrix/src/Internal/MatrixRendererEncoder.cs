@@ -162,14 +162,14 @@ namespace Barcodes.DataMatrix.Internal {
 			// fAuto takes the first table row that holds the data, otherwise only the preferred row is tried;
 			// eAuto takes the shortest stream of all modes
 			SymbolInfo[] table = SymbolSizeTable.SymbolSizes;
-			CodewordList2 best = null;
+			CodewordList best = null;
 			for (int f = m_PreferredFormat == PreferredFormats.fAuto ? 0 : (int)m_PreferredFormat - 1; best == null && table[f].Format >= 0; f++)
 			{
 				for (EncodingModes mode = EncodingModes.Ascii; mode <= EncodingModes.eANSIX12; mode++)
 				{
 					if (m_EncodingMode != EncodingModes.eAuto && mode != m_EncodingMode)
 						continue;
-					CodewordList2 s = EncodeStream(mode, data, table[f].DataCount);
+					CodewordList s = EncodeStream(mode, data, table[f].DataCount);
 					if (s == null)
 						continue;
 					m_bDataOk = true;
@@ -237,9 +237,9 @@ namespace Barcodes.DataMatrix.Internal {
 		/// Codewords of the data in one mode, ending as the end of data rules allow for a symbol of
 		/// cap data codewords (without pads); null when the mode cannot encode the data.
 		/// </summary>
-		private CodewordList2 EncodeStream(EncodingModes mode, byte[] d, int cap)
+		private CodewordList EncodeStream(EncodingModes mode, byte[] d, int cap)
 		{
-			CodewordList2 s = new CodewordList2(d.Length + 8);
+			CodewordList s = new CodewordList(d.Length + 8);
 			if (m_bStructuredAppend)
 			{
 				Add(s, STRUCT_APPEND);
@@ -273,7 +273,7 @@ namespace Barcodes.DataMatrix.Internal {
 			return s;
 		}
 
-		private static void Add(CodewordList2 s, int v)
+		private static void Add(CodewordList s, int v)
 		{
 			s.Add(new CodewordInfo((byte)v, false));
 		}
@@ -283,7 +283,7 @@ namespace Barcodes.DataMatrix.Internal {
 			return b >= '0' && b <= '9';
 		}
 
-		private static void AddAscii(CodewordList2 s, byte[] d, int from)
+		private static void AddAscii(CodewordList s, byte[] d, int from)
 		{
 			for (int i = from; i < d.Length; i++)
 			{
@@ -318,7 +318,7 @@ namespace Barcodes.DataMatrix.Internal {
 		/// is implied when exactly one codeword is left for one ASCII codeword; two values are
 		/// completed with a Shift 1. Without a whole triplet there is no latch at all.
 		/// </summary>
-		private static CodewordList2 EncodeTriplets(CodewordList2 s, byte[] d, int cap, byte latch, short[] map)
+		private static CodewordList EncodeTriplets(CodewordList s, byte[] d, int cap, byte latch, short[] map)
 		{
 			List<int> values = new List<int>();
 			int[] ends = new int[d.Length + 1];
@@ -348,7 +348,7 @@ namespace Barcodes.DataMatrix.Internal {
 			int n = d.Length;
 			while (ends[n] % 3 == 1 || (map == null && ends[n] % 3 == 2))
 				n--;
-			CodewordList2 tail = new CodewordList2(4);
+			CodewordList tail = new CodewordList(4);
 			AddAscii(tail, d, n);
 			if (n > 0)
 			{
@@ -373,7 +373,7 @@ namespace Barcodes.DataMatrix.Internal {
 		/// EDIFACT: four 6-bit values in three codewords. The rest ends with the unlatch value 31,
 		/// or goes to ASCII without it when at most two codewords are left and hold it.
 		/// </summary>
-		private static CodewordList2 EncodeEdifact(CodewordList2 s, byte[] d, int cap)
+		private static CodewordList EncodeEdifact(CodewordList s, byte[] d, int cap)
 		{
 			foreach (byte b in d)
 				if (b < 32 || b > 94)
@@ -381,7 +381,7 @@ namespace Barcodes.DataMatrix.Internal {
 			Add(s, EDI);
 			int n = d.Length / 4 * 4;
 			PackEdifact(s, d, 0, n, false);
-			CodewordList2 tail = new CodewordList2(4);
+			CodewordList tail = new CodewordList(4);
 			AddAscii(tail, d, n);
 			int rem = cap - s.Count;
 			if (n == d.Length && rem == 0)
@@ -393,7 +393,7 @@ namespace Barcodes.DataMatrix.Internal {
 			return s;
 		}
 
-		private static void PackEdifact(CodewordList2 s, byte[] d, int from, int to, bool unlatch)
+		private static void PackEdifact(CodewordList s, byte[] d, int from, int to, bool unlatch)
 		{
 			int bits = 0, count = 0;
 			for (int i = from; i < to + (unlatch ? 1 : 0); i++)
