@@ -94,13 +94,13 @@ namespace Barcodes.DataMatrix.Internal {
 		public Color BackgroundColor
 		{
 			get { return m_BackColor; }
-			set { m_BackColor = value; m_obbBrush.Color = value; }
+			set { m_BackColor = value; m_BackBrush.Color = value; }
 		}
 
 		public Color ForegroundColor
 		{
 			get { return m_ForeColor; }
-			set { m_ForeColor = value; m_obrBrush.Color = value; }
+			set { m_ForeColor = value; m_ForeBrush.Color = value; }
 		}
 
 		public bool IsDataToEncodeOk

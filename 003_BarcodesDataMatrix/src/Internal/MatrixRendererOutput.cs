@@ -26,7 +26,7 @@ namespace Barcodes.DataMatrix.Internal {
 			if (m_LastError != ErrorCodes.EC_OK)
 			{
 				if (!m_bTransparent && bEraseAll)
-					g.FillRectangle(m_obbBrush, rect);
+					g.FillRectangle(m_BackBrush, rect);
 				return;
 			}
 			int w = m_DrawMatrix.Width + 2 * QuietModules, h = m_DrawMatrix.Height + 2 * QuietModules;
@@ -36,8 +36,8 @@ namespace Barcodes.DataMatrix.Internal {
 			int cx = (int)(size * w), cy = (int)(size * h);
 			m_DrawRect = new Rectangle(rect.X + (rect.Width - cx) * (int)m_AlignH / 2, rect.Y + (rect.Height - cy) * (int)m_AlignV / 2, cx, cy);
 			if (!m_bTransparent)
-				g.FillRectangle(m_obbBrush, bEraseAll ? rect : m_DrawRect);
-			m_DrawMatrix.Paint(g, m_obrBrush, m_DrawRect.X + QuietModules * size, m_DrawRect.Y + QuietModules * size, size);
+				g.FillRectangle(m_BackBrush, bEraseAll ? rect : m_DrawRect);
+			m_DrawMatrix.Paint(g, m_ForeBrush, m_DrawRect.X + QuietModules * size, m_DrawRect.Y + QuietModules * size, size);
 		}
 
 		/// <summary>

@@ -209,8 +209,8 @@ namespace Barcodes.DataMatrix.Internal {
 			this.m_Codewords = new CodewordList(1000);			
 			
 			// The brushes are built from the initial colours.
-			m_obrBrush = new SolidBrush(m_ForeColor);
-			m_obbBrush = new SolidBrush(m_BackColor);
+			m_ForeBrush = new SolidBrush(m_ForeColor);
+			m_BackBrush = new SolidBrush(m_BackColor);
 
 			Initialize();
 		}
@@ -361,7 +361,7 @@ namespace Barcodes.DataMatrix.Internal {
 		private DrawMatrix m_DrawMatrix;
 		private Rectangle m_DrawRect;
 		private SymbolInfo m_SymbolInfo;
-		private SolidBrush m_obrBrush, m_obbBrush;
+		private SolidBrush m_ForeBrush, m_BackBrush;
 		private Bitmap m_LastConvertedImage;
 
 		#endregion
