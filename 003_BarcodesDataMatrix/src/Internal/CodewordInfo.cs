@@ -1,15 +1,15 @@
 namespace Barcodes.DataMatrix.Internal{
 /// <summary>
-/// Pairs one codeword byte with a flag that travels with it.
+/// Pairs one codeword byte with whether it belongs to a Base 256 field.
 /// </summary>
 internal class CodewordInfo
 	{
 		public byte Value;
-		public bool Flag;
-		public CodewordInfo(byte value,bool flag)
+		public bool IsBase256;
+		public CodewordInfo(byte value,bool isBase256)
 		{
 			Value=value;
-			Flag=flag;
+			IsBase256=isBase256;
 		}
 	}
 }

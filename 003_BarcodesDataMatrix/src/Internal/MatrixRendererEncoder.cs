@@ -197,7 +197,7 @@ namespace Barcodes.DataMatrix.Internal {
 				{
 					CodewordInfo ci = (CodewordInfo)best[i];
 					v = ci.Value;
-					if (ci.Flag && (v += (149 * (i + 1)) % 255 + 1) > 255)
+					if (ci.IsBase256 && (v += (149 * (i + 1)) % 255 + 1) > 255)
 						v -= 256;
 				}
 				else if (i > best.Count && (v += (149 * (i + 1)) % 253 + 1) > 254)
