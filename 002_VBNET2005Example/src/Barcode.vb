@@ -3,7 +3,7 @@ Imports Barcodes.Barcode
 Namespace Barcodes
 
     ''' <summary>
-    ''' One barcode for direct printing (Form1.2.vb): Draw puts it on a page through the project's
+    ''' One barcode for direct printing (Form1.DirectPrint.vb): Draw puts it on a page through the project's
     ''' BarcodeControl. Margins and sizes are in dots at DefaultDPI; a BarcodeWidth of 0 takes the
     ''' width of the symbol with modules of 1/100 inch.
     ''' </summary>
