@@ -44,8 +44,9 @@ namespace Barcodes.DataMatrix
 		[Category("DataMatrix"), Localizable(false), Browsable(true), Description("")]
 		public event System.EventHandler PreferredFormatChanged;
 
-		// Summary:
-		//     Occurs when the Encoding mode has been changed.
+		/// <summary>
+		/// Occurs when the Encoding mode has been changed.
+		/// </summary>
 		[Category("DataMatrix"), Localizable(false), Browsable(true), Description("")]
 		public event System.EventHandler EncodingModeChanged;
 
@@ -107,7 +108,7 @@ namespace Barcodes.DataMatrix
 		/// Occurs when QuietZoneSize has been changed.
 		/// </summary>
 		[Category("DataMatrix"), Localizable(false), Browsable(true), Description("")]
-		public event System. EventHandler QuietZoneSizeChanged;
+		public event System.EventHandler QuietZoneSizeChanged;
 
 		/// <summary>
 		/// Occurs when MatrixFormat has been changed.

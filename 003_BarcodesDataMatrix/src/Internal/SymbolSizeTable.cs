@@ -6,7 +6,7 @@ namespace Barcodes.DataMatrix.Internal{
 /// </summary>
 internal sealed class SymbolSizeTable{
 
- SymbolSizeTable(){;}
+ SymbolSizeTable(){}
 /// <summary>
 /// Entries are in PreferredFormats order, so the index of a format is its enum value minus one. For
 /// example, Size10x10 (1) is at index 0 and Size8x18 (25) is at index 24. Keep this order when

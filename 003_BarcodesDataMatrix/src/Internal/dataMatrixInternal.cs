@@ -163,7 +163,7 @@ namespace Barcodes.DataMatrix.Internal {
 	}
 
 	/// <summary>
-	/// The main GarraLin barcode generator class.
+	/// The main Data Matrix barcode generator class.
 	/// </summary>
 	internal sealed partial class MatrixRenderer
 	{				
@@ -219,7 +219,7 @@ namespace Barcodes.DataMatrix.Internal {
 
 		#region predefined objects
 
-		// special codewords of ECC 200 GarraLin
+		// special codewords of ECC 200 Data Matrix
 		private static readonly byte B256=231;
 		private static readonly byte TEX=239;
 		private static readonly byte FNC1=232;
@@ -368,7 +368,7 @@ namespace Barcodes.DataMatrix.Internal {
 	}
 
 	/// <summary>
-	/// Parameters of a GarraLin symbol format.
+	/// Parameters of a Data Matrix symbol format.
 	/// </summary>
 	internal class SymbolInfo
 	{
