@@ -15,13 +15,13 @@ namespace Barcodes.DataMatrix
 	[ToolboxBitmap(typeof(DataMatrixControl), "main.bmp")]
 	public class DataMatrixControl : System.Windows.Forms.Control, System.ComponentModel.ISupportInitialize
 	{
-		private MatrixRenderer m_Instance;
+		private MatrixRenderer m_Renderer;
 
 		public DataMatrixControl()
 		{
 			// The renderer is created before anything else because every property, event handler
 			// and paint call on this control forwards to it.
-			m_Instance = new MatrixRenderer();
+			m_Renderer = new MatrixRenderer();
 			// Opaque tells WinForms the control paints its whole client area itself, so no
 			// separate background erase happens before OnPaint; ResizeRedraw makes every resize
 			// repaint the whole control, which the alignment and quiet zone need.
@@ -289,7 +289,7 @@ namespace Barcodes.DataMatrix
 		{
 			// BeginInit and FreezeEncode share the same renderer flag, so a designer init block
 			// also shows up as FreezeEncode being true until EndInit runs.
-			this.m_Instance.m_bInit = true;
+			this.m_Renderer.m_bInit = true;
 		}
 
 		/// <summary>
@@ -299,7 +299,7 @@ namespace Barcodes.DataMatrix
 		{
 			// This clears the flag directly and does not call Invalidate, unlike the FreezeEncode
 			// setter.
-			this.m_Instance.m_bInit = false;
+			this.m_Renderer.m_bInit = false;
 		}
 
 		/// <summary>
@@ -310,7 +310,7 @@ namespace Barcodes.DataMatrix
 		{
 			// The renderer paints the full client rectangle; with the Opaque style set, this call
 			// is the only thing that fills the control's background.
-			this.m_Instance.Draw(pe.Graphics, base.ClientRectangle, true);
+			this.m_Renderer.Draw(pe.Graphics, base.ClientRectangle, true);
 			// The base call comes after drawing so any Paint event handlers draw on top of the
 			// barcode.
 			base.OnPaint(pe);
@@ -329,24 +329,24 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.DataToEncode;
+				return this.m_Renderer.DataToEncode;
 			}
 			set
 			{
-				if (this.m_Instance.DataToEncode != value)
+				if (this.m_Renderer.DataToEncode != value)
 				{
 					// to resize...
-					PreferredFormats old = this.m_Instance.FullMatrixFormat;
+					PreferredFormats old = this.m_Renderer.FullMatrixFormat;
 					// The changed event fires after the new value is stored, so a handler that
 					// reads DataToEncode sees the new text.
 					// An equal string exits early through the inequality check, so setting the
 					// same text raises no events and does not repaint.
-					this.m_Instance.DataToEncode = value;
+					this.m_Renderer.DataToEncode = value;
 					OnDataToEncodeChanged();
 					base.Invalidate();
 					// MatrixFormatChanged is raised after the new value is stored and only when
 					// the resolved format differs, so handlers of that event see the new size.
-					if (old != this.m_Instance.FullMatrixFormat)
+					if (old != this.m_Renderer.FullMatrixFormat)
 						OnMatrixFormatChanged();
 				}
 			}
@@ -360,20 +360,20 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.PreferredFormat;
+				return this.m_Renderer.PreferredFormat;
 			}
 			set
 			{
-				if (this.m_Instance.PreferredFormat != value)
+				if (this.m_Renderer.PreferredFormat != value)
 				{
 					// to resize...
-					PreferredFormats old = this.m_Instance.FullMatrixFormat;
+					PreferredFormats old = this.m_Renderer.FullMatrixFormat;
 					// As with the other setters, the changed event runs after the stored value is
 					// updated.
-					this.m_Instance.PreferredFormat = value;
+					this.m_Renderer.PreferredFormat = value;
 					OnPreferredFormatChanged();
 					base.Invalidate();
-					if (old != this.m_Instance.FullMatrixFormat)
+					if (old != this.m_Renderer.FullMatrixFormat)
 						OnMatrixFormatChanged();
 				}
 			}
@@ -387,18 +387,18 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.EncodingMode;
+				return this.m_Renderer.EncodingMode;
 			}
 			set
 			{
-				if (this.m_Instance.EncodingMode != value)
+				if (this.m_Renderer.EncodingMode != value)
 				{
 					// to resize...
-					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					this.m_Instance.EncodingMode = value;
+					PreferredFormats old = this.m_Renderer.FullMatrixFormat;
+					this.m_Renderer.EncodingMode = value;
 					OnEncodingModeChanged();
 					base.Invalidate();
-					if (old != this.m_Instance.FullMatrixFormat)
+					if (old != this.m_Renderer.FullMatrixFormat)
 						OnMatrixFormatChanged();
 				}
 			}
@@ -412,15 +412,15 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.Orientation;
+				return this.m_Renderer.Orientation;
 			}
 			set
 			{
-				if (this.m_Instance.Orientation != value)
+				if (this.m_Renderer.Orientation != value)
 				{
 					// Orientation only changes how the symbol is drawn, so there is no format
 					// comparison here.
-					this.m_Instance.Orientation = value;
+					this.m_Renderer.Orientation = value;
 					OnOrientationChanged();
 					base.Invalidate();
 				}
@@ -435,14 +435,14 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.Transparent;
+				return this.m_Renderer.Transparent;
 			}
 			set
 			{
-				if (this.m_Instance.Transparent != value)
+				if (this.m_Renderer.Transparent != value)
 				{
 					// Transparency only affects drawing, so the resolved format is not compared.
-					this.m_Instance.Transparent = value;
+					this.m_Renderer.Transparent = value;
 					OnTransparentChanged();
 					base.Invalidate();
 				}
@@ -457,15 +457,15 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.IncludeQuietZones;
+				return this.m_Renderer.IncludeQuietZones;
 			}
 			set
 			{
-				if (this.m_Instance.IncludeQuietZones != value)
+				if (this.m_Renderer.IncludeQuietZones != value)
 				{
 					// The quiet zone affects only the margin around the symbol, not the resolved
 					// format.
-					this.m_Instance.IncludeQuietZones = value;
+					this.m_Renderer.IncludeQuietZones = value;
 					OnQuietZoneChanged();
 					base.Invalidate();
 				}
@@ -481,13 +481,13 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.AlignmentHorizontal;
+				return this.m_Renderer.AlignmentHorizontal;
 			}
 			set
 			{
-				if (this.m_Instance.AlignmentHorizontal != value)
+				if (this.m_Renderer.AlignmentHorizontal != value)
 				{
-					this.m_Instance.AlignmentHorizontal = value;
+					this.m_Renderer.AlignmentHorizontal = value;
 					OnAlignHChanged();
 					base.Invalidate();
 				}
@@ -503,13 +503,13 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.AlignmentVertical;
+				return this.m_Renderer.AlignmentVertical;
 			}
 			set
 			{
-				if (this.m_Instance.AlignmentVertical != value)
+				if (this.m_Renderer.AlignmentVertical != value)
 				{
-					this.m_Instance.AlignmentVertical = value;
+					this.m_Renderer.AlignmentVertical = value;
 					OnAlignVChanged();
 					base.Invalidate();
 				}
@@ -524,18 +524,18 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.StructuredAppend;
+				return this.m_Renderer.StructuredAppend;
 			}
 			set
 			{
-				if (this.m_Instance.StructuredAppend != value)
+				if (this.m_Renderer.StructuredAppend != value)
 				{
 					// to resize...
-					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					this.m_Instance.StructuredAppend = value;
+					PreferredFormats old = this.m_Renderer.FullMatrixFormat;
+					this.m_Renderer.StructuredAppend = value;
 					OnStructuredAppendChanged();
 					base.Invalidate();
-					if (old != this.m_Instance.FullMatrixFormat)
+					if (old != this.m_Renderer.FullMatrixFormat)
 						OnMatrixFormatChanged();
 				}
 			}
@@ -549,20 +549,20 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.StructuredAppendPos;
+				return this.m_Renderer.StructuredAppendPos;
 			}
 			set
 			{
-				if (this.m_Instance.StructuredAppendPos != value)
+				if (this.m_Renderer.StructuredAppendPos != value)
 				{
 					// to resize...
-					PreferredFormats old = this.m_Instance.FullMatrixFormat;
+					PreferredFormats old = this.m_Renderer.FullMatrixFormat;
 					// Every structured append parameter goes through the same before and after
 					// format comparison, as the header can affect the capacity.
-					this.m_Instance.StructuredAppendPos = value;
+					this.m_Renderer.StructuredAppendPos = value;
 					OnStructuredAppendPosChanged();
 					base.Invalidate();
-					if (old != this.m_Instance.FullMatrixFormat)
+					if (old != this.m_Renderer.FullMatrixFormat)
 						OnMatrixFormatChanged();
 				}
 			}
@@ -576,18 +576,18 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.StructuredAppendTotal;
+				return this.m_Renderer.StructuredAppendTotal;
 			}
 			set
 			{
-				if (this.m_Instance.StructuredAppendTotal != value)
+				if (this.m_Renderer.StructuredAppendTotal != value)
 				{
 					// to resize...
-					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					this.m_Instance.StructuredAppendTotal = value;
+					PreferredFormats old = this.m_Renderer.FullMatrixFormat;
+					this.m_Renderer.StructuredAppendTotal = value;
 					OnStructuredAppendTotalChanged();
 					base.Invalidate();
-					if (old != this.m_Instance.FullMatrixFormat)
+					if (old != this.m_Renderer.FullMatrixFormat)
 						OnMatrixFormatChanged();
 				}
 			}
@@ -601,18 +601,18 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.StructuredAppendID;
+				return this.m_Renderer.StructuredAppendID;
 			}
 			set
 			{
-				if (this.m_Instance.StructuredAppendID != value)
+				if (this.m_Renderer.StructuredAppendID != value)
 				{
 					// to resize...
-					PreferredFormats old = this.m_Instance.FullMatrixFormat;
-					this.m_Instance.StructuredAppendID = value;
+					PreferredFormats old = this.m_Renderer.FullMatrixFormat;
+					this.m_Renderer.StructuredAppendID = value;
 					OnStructuredAppendIDChanged();
 					base.Invalidate();
-					if (old != this.m_Instance.FullMatrixFormat)
+					if (old != this.m_Renderer.FullMatrixFormat)
 						OnMatrixFormatChanged();
 				}
 			}
@@ -626,15 +626,15 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.QuietZoneModules;
+				return this.m_Renderer.QuietZoneModules;
 			}
 			set
 			{
-				if (this.m_Instance.QuietZoneModules != value)
+				if (this.m_Renderer.QuietZoneModules != value)
 				{
 					// The size in modules changes only the margin, so the format is not rechecked
 					// here.
-					this.m_Instance.QuietZoneModules = value;
+					this.m_Renderer.QuietZoneModules = value;
 					OnQuietZoneSizeChanged();
 					base.Invalidate();
 				}
@@ -649,7 +649,7 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.IsDataToEncodeOk;
+				return this.m_Renderer.IsDataToEncodeOk;
 			}
 		}
 
@@ -661,7 +661,7 @@ namespace Barcodes.DataMatrix
 		{
 		get
 		{
-			return this.m_Instance.IsMatrixSizeOk;
+			return this.m_Renderer.IsMatrixSizeOk;
 		}
 		}
 
@@ -673,7 +673,7 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.FullMatrixFormat;
+				return this.m_Renderer.FullMatrixFormat;
 			}
 		}
 
@@ -685,16 +685,16 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.BackgroundColor;
+				return this.m_Renderer.BackgroundColor;
 			}
 			// A repaint happens only when the renderer's colour actually changes; the base
 			// property is kept in step so code that reads Control.BackColor agrees with it.
 			set
 			{
 				// The comparison is against the renderer's colour, not the base control's colour.
-				if (this.m_Instance.BackgroundColor != value)
+				if (this.m_Renderer.BackgroundColor != value)
 				{
-					this.m_Instance.BackgroundColor = value;
+					this.m_Renderer.BackgroundColor = value;
 					base.BackColor = value;
 					base.Invalidate();
 				}
@@ -709,15 +709,15 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.ForegroundColor;
+				return this.m_Renderer.ForegroundColor;
 			}
 			set
 			{
-				if (this.m_Instance.ForegroundColor != value)
+				if (this.m_Renderer.ForegroundColor != value)
 				{
 					// The base ForeColor is set too so that inherited behaviour sees the same
 					// colour as the renderer.
-					this.m_Instance.ForegroundColor = value;
+					this.m_Renderer.ForegroundColor = value;
 					base.ForeColor = value;
 					base.Invalidate();
 				}
@@ -732,14 +732,14 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.m_bInit;
+				return this.m_Renderer.m_bInit;
 			}
 			set
 			{
 				// This reads the same flag that BeginInit and EndInit set.
-				if (this.m_Instance.m_bInit != value)
+				if (this.m_Renderer.m_bInit != value)
 				{
-					this.m_Instance.m_bInit = value;
+					this.m_Renderer.m_bInit = value;
 					OnFreezeEncodeChanged();
 					// The control repaints only when unfrozen; while frozen, changes are held back
 					// and no invalidate is needed.
@@ -757,15 +757,15 @@ namespace Barcodes.DataMatrix
 		{
 			get
 			{
-				return this.m_Instance.m_nJPEGQuality;
+				return this.m_Renderer.m_nJPEGQuality;
 			}
 			set
 			{
 				// The value is stored without a range check and without Invalidate, since JPEG
 				// quality only affects saved images and not the on-screen paint.
-				if (this.m_Instance.m_nJPEGQuality != value)
+				if (this.m_Renderer.m_nJPEGQuality != value)
 				{
-					this.m_Instance.m_nJPEGQuality = value;
+					this.m_Renderer.m_nJPEGQuality = value;
 					OnJPEGQualityChanged();
 				}
 			}
@@ -788,7 +788,7 @@ namespace Barcodes.DataMatrix
 		{
 			// The width and height are in the units chosen by dm; the result reports failure as an
 			// ErrorCodes value instead of throwing an exception.
-			return this.m_Instance.SaveToImageFile(cx, cy, sFileName, lRes, dm);
+			return this.m_Renderer.SaveToImageFile(cx, cy, sFileName, lRes, dm);
 		}
 
 		/// <summary>
@@ -799,7 +799,7 @@ namespace Barcodes.DataMatrix
 		/// <returns>One of the ErrorCodes values</returns>
 		public ErrorCodes CopyToClipboard(int cx, int cy)
 		{
-			return this.m_Instance.CopyToClipboard(cx, cy);
+			return this.m_Renderer.CopyToClipboard(cx, cy);
 		}
 
 		/// <summary>
@@ -816,7 +816,7 @@ namespace Barcodes.DataMatrix
 		{
 			// The two overloads differ only in the target: one takes a raw device context handle,
 			// the other takes a Graphics object.
-			return this.m_Instance.DrawMatrixToSize(x, y, cx, cy, dm, hDC);
+			return this.m_Renderer.DrawMatrixToSize(x, y, cx, cy, dm, hDC);
 		}
 
 		/// <summary>
@@ -831,7 +831,7 @@ namespace Barcodes.DataMatrix
 		/// <returns>One of the ErrorCodes values</returns>
 		public ErrorCodes DrawMatrixToSize(double x, double y, double cx, double cy, Dimensions dm, Graphics gr)
 		{
-			return this.m_Instance.DrawMatrixToSize(x, y, cx, cy, dm, gr);
+			return this.m_Renderer.DrawMatrixToSize(x, y, cx, cy, dm, gr);
 		}
 
 		/// <summary>
@@ -848,7 +848,7 @@ namespace Barcodes.DataMatrix
 		{
 			// width and height are always assigned, because they are out parameters, even when an
 			// error code is returned.
-			return this.m_Instance.GetMatrixSize(lModule, xRes, yRes, dmIn, dmOut, out width, out height);
+			return this.m_Renderer.GetMatrixSize(lModule, xRes, yRes, dmIn, dmOut, out width, out height);
 		}
 		
 		/// <summary>
