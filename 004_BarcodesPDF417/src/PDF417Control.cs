@@ -683,18 +683,18 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.jv;
+				return this.writer.DataToEncode;
 			}
 			set
 			{
 				// The inequality check means assigning the current text raises no event and causes
 				// no repaint. For strings this compares content, not references.
-				if (this.writer.jv != value)
+				if (this.writer.DataToEncode != value)
 				{
 					// The event fires after the new text is stored, so a handler that reads
 					// DataToEncode sees the new value. Every setter in this class
 					// except BackColor and ForeColor follows the same store-then-raise order.
-					this.writer.jv = value;
+					this.writer.DataToEncode = value;
 					this.OnDataToEncodeChanged();
 					Invalidate();
 				}
@@ -714,13 +714,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.jw;
+				return this.writer.CompactionMode;
 			}
 			set
 			{
-				if (this.writer.jw != value)
+				if (this.writer.CompactionMode != value)
 				{
-					this.writer.jw = value;
+					this.writer.CompactionMode = value;
 					this.OnCompactionModeChanged();
 					Invalidate();
 				}
@@ -740,13 +740,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.jx;
+				return this.writer.ErrorCorrectionLevel;
 			}
 			set
 			{
-				if (this.writer.jx != value)
+				if (this.writer.ErrorCorrectionLevel != value)
 				{
-					this.writer.jx = value;
+					this.writer.ErrorCorrectionLevel = value;
 					this.OnErrorCorrectionLevelChanged();
 					Invalidate();
 				}
@@ -766,15 +766,15 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.jy;
+				return this.writer.DataColumns;
 			}
 			set
 			{
 				// Accepted as is, including zero or negative values; the control does not clamp
 				// columns.
-				if (this.writer.jy != value)
+				if (this.writer.DataColumns != value)
 				{
-					this.writer.jy = value;
+					this.writer.DataColumns = value;
 					this.OnDataColumnsChanged();
 					Invalidate();
 				}
@@ -794,14 +794,14 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.jz;
+				return this.writer.DataRows;
 			}
 			set
 			{
 				// Rows are not checked against DataColumns here; the pair is stored separately.
-				if (this.writer.jz != value)
+				if (this.writer.DataRows != value)
 				{
-					this.writer.jz = value;
+					this.writer.DataRows = value;
 					this.OnDataRowsChanged();
 					Invalidate();
 				}
@@ -821,13 +821,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.ka;
+				return this.writer.CompactPDF;
 			}
 			set
 			{
-				if (this.writer.ka != value)
+				if (this.writer.CompactPDF != value)
 				{
-					this.writer.ka = value;
+					this.writer.CompactPDF = value;
 					this.OnCompactPDFChanged();
 					Invalidate();
 				}
@@ -846,13 +846,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kb;
+				return this.writer.QuietZone;
 			}
 			set
 			{
-				if (this.writer.kb != value)
+				if (this.writer.QuietZone != value)
 				{
-					this.writer.kb = value;
+					this.writer.QuietZone = value;
 					this.OnQuietZoneChanged();
 					Invalidate();
 				}
@@ -871,15 +871,15 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kc;
+				return this.writer.Y2XRatio;
 			}
 			set
 			{
 				// Exact floating-point comparison: a value that differs only in the last bits
 				// still counts as a change and raises the event.
-				if (this.writer.kc != value)
+				if (this.writer.Y2XRatio != value)
 				{
-					this.writer.kc = value;
+					this.writer.Y2XRatio = value;
 					this.OnY2XRatioChanged();
 					Invalidate();
 				}
@@ -898,13 +898,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kd;
+				return this.writer.Orientation;
 			}
 			set
 			{
-				if (this.writer.kd != value)
+				if (this.writer.Orientation != value)
 				{
-					this.writer.kd = value;
+					this.writer.Orientation = value;
 					this.OnOrientationChanged();
 					Invalidate();
 				}
@@ -924,13 +924,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.ke;
+				return this.writer.Transparent;
 			}
 			set
 			{
-				if (this.writer.ke != value)
+				if (this.writer.Transparent != value)
 				{
-					this.writer.ke = value;
+					this.writer.Transparent = value;
 					this.OnTransparentChanged();
 					Invalidate();
 				}
@@ -950,18 +950,18 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kf;
+				return this.writer.BackColor;
 			}
 			set
 			{
 				// Unlike the other setters, changing the colour raises no change event. The value
 				// is kept both in the writer and on the base control, so the getter and the base
 				// Control state stay in step.
-				if (this.writer.kf != value)
+				if (this.writer.BackColor != value)
 				{
 					// The writer's copy is stored first; the getter only ever reads the writer's
 					// field, never base.BackColor.
-					this.writer.kf = value;
+					this.writer.BackColor = value;
 					base.BackColor = value;
 					Invalidate();
 				}
@@ -980,15 +980,15 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kg;
+				return this.writer.ForeColor;
 			}
 			set
 			{
-				if (this.writer.kg != value)
+				if (this.writer.ForeColor != value)
 				{
 					// As with BackColor, no change event fires here. The base control also
 					// receives the colour so inherited behaviour sees it.
-					this.writer.kg = value;
+					this.writer.ForeColor = value;
 					base.ForeColor = value;
 					Invalidate();
 				}
@@ -1008,13 +1008,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kh;
+				return this.writer.AlignH;
 			}
 			set
 			{
-				if (this.writer.kh != value)
+				if (this.writer.AlignH != value)
 				{
-					this.writer.kh = value;
+					this.writer.AlignH = value;
 					this.OnAlignHChanged();
 					Invalidate();
 				}
@@ -1034,13 +1034,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.ki;
+				return this.writer.AlignV;
 			}
 			set
 			{
-				if (this.writer.ki != value)
+				if (this.writer.AlignV != value)
 				{
-					this.writer.ki = value;
+					this.writer.AlignV = value;
 					this.OnAlignVChanged();
 					Invalidate();
 				}
@@ -1060,15 +1060,15 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kj;
+				return this.writer.MacroPDF;
 			}
 			set
 			{
-				if (this.writer.kj != value)
+				if (this.writer.MacroPDF != value)
 				{
 					// Switching macro mode raises its event and repaints like any other setting.
 					// The macro fields below are kept whether or not this flag is on.
-					this.writer.kj = value;
+					this.writer.MacroPDF = value;
 					this.OnMacroPDFChanged();
 					Invalidate();
 				}
@@ -1088,14 +1088,14 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kk;
+				return this.writer.MacroPDFSegmentCount;
 			}
 			set
 			{
-				if (this.writer.kk != value)
+				if (this.writer.MacroPDFSegmentCount != value)
 				{
 					// Any int is passed through; this setter does no range checking of its own.
-					this.writer.kk = value;
+					this.writer.MacroPDFSegmentCount = value;
 					this.OnMacroPDFSegmentCountChanged();
 					Invalidate();
 				}
@@ -1115,15 +1115,15 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kl;
+				return this.writer.MacroPDFSegmentIdx;
 			}
 			set
 			{
-				if (this.writer.kl != value)
+				if (this.writer.MacroPDFSegmentIdx != value)
 				{
 					// Stored without checking it against MacroPDFSegmentCount. Any consistency
 					// between the two is left to the writer.
-					this.writer.kl = value;
+					this.writer.MacroPDFSegmentIdx = value;
 					this.OnMacroPDFSegmentIdxChanged();
 					Invalidate();
 				}
@@ -1143,13 +1143,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.km;
+				return this.writer.MacroPDFFileID;
 			}
 			set
 			{
-				if (this.writer.km != value)
+				if (this.writer.MacroPDFFileID != value)
 				{
-					this.writer.km = value;
+					this.writer.MacroPDFFileID = value;
 					this.OnMacroPDFFileIDChanged();
 					Invalidate();
 				}
@@ -1169,13 +1169,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kn;
+				return this.writer.MacroPDFFileName;
 			}
 			set
 			{
-				if (this.writer.kn != value)
+				if (this.writer.MacroPDFFileName != value)
 				{
-					this.writer.kn = value;
+					this.writer.MacroPDFFileName = value;
 					this.OnMacroPDFFileNameChanged();
 					Invalidate();
 				}
@@ -1195,13 +1195,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.ko;
+				return this.writer.MacroPDFTimeStamp;
 			}
 			set
 			{
-				if (this.writer.ko != value)
+				if (this.writer.MacroPDFTimeStamp != value)
 				{
-					this.writer.ko = value;
+					this.writer.MacroPDFTimeStamp = value;
 					this.OnMacroPDFTimeStampChanged();
 					Invalidate();
 				}
@@ -1221,13 +1221,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kp;
+				return this.writer.MacroPDFSender;
 			}
 			set
 			{
-				if (this.writer.kp != value)
+				if (this.writer.MacroPDFSender != value)
 				{
-					this.writer.kp = value;
+					this.writer.MacroPDFSender = value;
 					this.OnMacroPDFSenderChanged();
 					Invalidate();
 				}
@@ -1247,13 +1247,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kq;
+				return this.writer.MacroPDFAddressee;
 			}
 			set
 			{
-				if (this.writer.kq != value)
+				if (this.writer.MacroPDFAddressee != value)
 				{
-					this.writer.kq = value;
+					this.writer.MacroPDFAddressee = value;
 					this.OnMacroPDFAddresseeChanged();
 					Invalidate();
 				}
@@ -1273,15 +1273,15 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kr;
+				return this.writer.MacroPDFFileSize;
 			}
 			set
 			{
-				if (this.writer.kr != value)
+				if (this.writer.MacroPDFFileSize != value)
 				{
 					// Accepted as is, including zero or negative values; validation, if any,
 					// belongs to the writer.
-					this.writer.kr = value;
+					this.writer.MacroPDFFileSize = value;
 					this.OnMacroPDFFileSizeChanged();
 					Invalidate();
 				}
@@ -1301,13 +1301,13 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.ks;
+				return this.writer.MacroPDFChecksum;
 			}
 			set
 			{
-				if (this.writer.ks != value)
+				if (this.writer.MacroPDFChecksum != value)
 				{
-					this.writer.ks = value;
+					this.writer.MacroPDFChecksum = value;
 					this.OnMacroPDFChecksumChanged();
 					Invalidate();
 				}
@@ -1327,15 +1327,15 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.kt;
+				return this.writer.JPEGQuality;
 			}
 			set
 			{
-				if (this.writer.kt != value)
+				if (this.writer.JPEGQuality != value)
 				{
 					// No Invalidate here. This value does not change the symbol drawn on screen,
 					// so a change needs no repaint.
-					this.writer.kt = value;
+					this.writer.JPEGQuality = value;
 					this.OnJPEGQualityChanged();
 				}
 			}
@@ -1356,15 +1356,15 @@ namespace Barcodes.PDF417
 		{
 			get
 			{
-				return this.writer.ku;
+				return this.writer.FreezeEncode;
 			}
 			set
 			{
-				if (this.writer.ku != value)
+				if (this.writer.FreezeEncode != value)
 				{
 					// Raised after the flag is stored, like the other setters, so handlers
 					// see the new freeze state.
-					this.writer.ku = value;
+					this.writer.FreezeEncode = value;
 					this.OnFreezeEncodeChanged();
 					// Only turning freeze off triggers a repaint. Turning it on just stores the
 					// flag, so whatever was last painted stays on screen until something else

@@ -47,159 +47,159 @@ namespace Barcodes.PDF417.Internals
 			myJPEGQuality = 100;
 		}
 
-		internal string jv
+		internal string DataToEncode
 		{
 			get { return myMessageToEncode; }
 			set { myMessageToEncode = value; myEncoded = false; }
 		}
 
-		internal CompactionModes jw
+		internal CompactionModes CompactionMode
 		{
 			get { return myCompactionMode; }
 			set { myCompactionMode = value; myEncoded = false; }
 		}
 
-		internal ErrorCorrectionLevels jx
+		internal ErrorCorrectionLevels ErrorCorrectionLevel
 		{
 			get { return myErrorCorLev; }
 			set { myErrorCorLev = value; myEncoded = false; }
 		}
 
-		internal int jy
+		internal int DataColumns
 		{
 			get { return myColumns; }
 			set { myColumns = (short)value; myEncoded = false; }
 		}
 
-		internal int jz
+		internal int DataRows
 		{
 			get { return myRows; }
 			set { myRows = (short)value; myEncoded = false; }
 		}
 
-		internal bool ka
+		internal bool CompactPDF
 		{
 			get { return myTruncated; }
 			set { myTruncated = value; myEncoded = false; }
 		}
 
-		internal bool kb
+		internal bool QuietZone
 		{
 			get { return myQuietZone; }
 			set { myQuietZone = value; }
 		}
 
-		internal double kc
+		internal double Y2XRatio
 		{
 			get { return myY2XRatio; }
 			set { myY2XRatio = value; myEncoded = false; }
 		}
 
-		internal Orientations kd
+		internal Orientations Orientation
 		{
 			get { return myOrientation; }
 			set { myOrientation = value; }
 		}
 
-		internal bool ke
+		internal bool Transparent
 		{
 			get { return myTransparent; }
 			set { myTransparent = value; }
 		}
 
 		/// <summary>
-		/// BackColor: the colour that fills the background, drawn with mySolidBrushBC, which the
+		/// The colour that fills the background, drawn with mySolidBrushBC, which the
 		/// constructor builds from myColorToFill.
 		/// </summary>
-		internal Color kf
+		internal Color BackColor
 		{
 			get { return myColorToFill; }
 			set { myColorToFill = value; mySolidBrushBC.Color = value; }
 		}
 
 		/// <summary>
-		/// ForeColor: the bars, drawn with mySolidBrushC, which the constructor builds from
+		/// The colour of the bars, drawn with mySolidBrushC, which the constructor builds from
 		/// myBackColor.
 		/// </summary>
-		internal Color kg
+		internal Color ForeColor
 		{
 			get { return myBackColor; }
 			set { myBackColor = value; mySolidBrushC.Color = value; }
 		}
 
-		internal HorizontalAlignment kh
+		internal HorizontalAlignment AlignH
 		{
 			get { return myHorAlign; }
 			set { myHorAlign = value; }
 		}
 
-		internal VerticalAlignment ki
+		internal VerticalAlignment AlignV
 		{
 			get { return myVerAlign; }
 			set { myVerAlign = value; }
 		}
 
-		internal bool kj
+		internal bool MacroPDF
 		{
 			get { return myMacroPDF; }
 			set { myMacroPDF = value; myEncoded = false; }
 		}
 
-		internal int kk
+		internal int MacroPDFSegmentCount
 		{
 			get { return myMacroSegmentCount; }
 			set { myMacroSegmentCount = value; myEncoded = false; }
 		}
 
-		internal int kl
+		internal int MacroPDFSegmentIdx
 		{
 			get { return myMacroSegmentIdx; }
 			set { myMacroSegmentIdx = value; myEncoded = false; }
 		}
 
-		internal string km
+		internal string MacroPDFFileID
 		{
 			get { return myMacroFileID; }
 			set { myMacroFileID = value; myEncoded = false; }
 		}
 
-		internal string kn
+		internal string MacroPDFFileName
 		{
 			get { return myMacroFileName; }
 			set { myMacroFileName = value; myEncoded = false; }
 		}
 
-		internal string ko
+		internal string MacroPDFTimeStamp
 		{
 			get { return myMacroTimeStamp; }
 			set { myMacroTimeStamp = value; myEncoded = false; }
 		}
 
-		internal string kp
+		internal string MacroPDFSender
 		{
 			get { return myMacroSender; }
 			set { myMacroSender = value; myEncoded = false; }
 		}
 
-		internal string kq
+		internal string MacroPDFAddressee
 		{
 			get { return myMacroAddressee; }
 			set { myMacroAddressee = value; myEncoded = false; }
 		}
 
-		internal int kr
+		internal int MacroPDFFileSize
 		{
 			get { return myMacroFileSize; }
 			set { myMacroFileSize = value; myEncoded = false; }
 		}
 
-		internal int ks
+		internal int MacroPDFChecksum
 		{
 			get { return myMacroChecksum; }
 			set { myMacroChecksum = value; myEncoded = false; }
 		}
 
-		internal int kt
+		internal int JPEGQuality
 		{
 			get { return myJPEGQuality; }
 			set { myJPEGQuality = value; }
@@ -208,7 +208,7 @@ namespace Barcodes.PDF417.Internals
 		/// <summary>
 		/// While set, setting changes do not encode again; the last symbol is drawn.
 		/// </summary>
-		internal bool ku
+		internal bool FreezeEncode
 		{
 			get { return myFreezeEncode; }
 			set { myFreezeEncode = value; }
