@@ -57,7 +57,7 @@ namespace Barcodes.PDF417
 			// dereferences the writer.
 			this.writer = new Barcodes.PDF417.Internals.BarcodeWriter();
 			// Opaque stops Windows Forms from painting the background before OnPaint, so the whole
-			// client rectangle is left to the writer's gg. ResizeRedraw makes every resize repaint
+			// client rectangle is left to the writer's Paint. ResizeRedraw makes every resize repaint
 			// the full control instead of only the newly exposed strip, which matters because
 			// painting is driven by ClientRectangle.
 			this.SetStyle(System.Windows.Forms.ControlStyles.Opaque | System.Windows.Forms.ControlStyles.ResizeRedraw, true); 
@@ -86,7 +86,7 @@ namespace Barcodes.PDF417
 			// The writer draws into the full client rectangle on every paint; the control itself
 			// keeps no cached image. Base OnPaint runs afterwards, so Paint event subscribers draw
 			// on top of the symbol.
-			this.writer.gg(pe.Graphics, this.ClientRectangle);
+			this.writer.Paint(pe.Graphics, this.ClientRectangle);
 			base.OnPaint(pe);
 		}
 
@@ -1389,7 +1389,7 @@ namespace Barcodes.PDF417
 		{
 			// Passes straight through to the writer; success or failure is reported only through
 			// the returned ErrorCodes value, not by exceptions raised here.
-			return this.writer.fy(cx, cy, sFileName, lRes, dm);
+			return this.writer.SaveToImageFile(cx, cy, sFileName, lRes, dm);
 		}
 
 		/// <summary>
@@ -1401,7 +1401,7 @@ namespace Barcodes.PDF417
 		public ErrorCodes CopyToClipboard(int cx, int cy) 
 		{
 			// Pixel sizes are passed unchanged; the result code from the writer is returned as is.
-			return this.writer.fz(cx, cy);
+			return this.writer.CopyToClipboard(cx, cy);
 		}
 
 		/// <summary>
@@ -1418,7 +1418,7 @@ namespace Barcodes.PDF417
 		{
 			// The overload that takes a raw device context handle. The caller owns hDC and must
 			// keep it valid for the length of the call.
-			return this.writer.ga(x, y, cx, cy, dm, hDC);
+			return this.writer.DrawPDF417ToSize(x, y, cx, cy, dm, hDC);
 		}
 
 		/// <summary>
@@ -1435,7 +1435,7 @@ namespace Barcodes.PDF417
 		{
 			// Same operation as the hDC overload, but it draws onto a Graphics object the caller
 			// owns.
-			return this.writer.ga(x, y, cx, cy, dm, gr);
+			return this.writer.DrawPDF417ToSize(x, y, cx, cy, dm, gr);
 		}
 
 		/// <summary>
@@ -1453,7 +1453,7 @@ namespace Barcodes.PDF417
 		{
 			// The outputs width and height are assigned by the writer. Callers should check the
 			// returned code before using them.
-			return this.writer.io(xDim, xRes, yRes, dmIn, dmOut, out width, out height);
+			return this.writer.GetPDF417Size(xDim, xRes, yRes, dmIn, dmOut, out width, out height);
 		}
 
 		/// <summary>
@@ -1475,7 +1475,7 @@ namespace Barcodes.PDF417
 		{
 			 // Looks up the message through the writer, so the text matches the codes returned by
 			 // the save, copy, draw and size methods.
-			 return this.writer.gh(errCode);
+			 return this.writer.GetErrorMessage(errCode);
 		}
 	}
 }

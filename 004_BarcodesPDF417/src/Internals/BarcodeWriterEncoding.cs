@@ -417,18 +417,18 @@ namespace Barcodes.PDF417.Internals
 		/// <summary>
 		/// Paints the control: the symbol, or the message of the error that stops it.
 		/// </summary>
-		internal void gg(Graphics g, Rectangle rect)
+		internal void Paint(Graphics g, Rectangle rect)
 		{
 			ErrorCodes ec = Render(g, rect);
 			if (ec != ErrorCodes.Ok)
-				g.DrawString(gh(ec), SystemFonts.DefaultFont, mySolidBrushC, rect);
+				g.DrawString(GetErrorMessage(ec), SystemFonts.DefaultFont, mySolidBrushC, rect);
 		}
 
 		/// <summary>
 		/// Saves a cx by cy image (in dm units at lRes dots per inch); the file's extension gives
 		/// the format: bmp, png, gif, tif or jpg (with the JPEG quality).
 		/// </summary>
-		internal ErrorCodes fy(double cx, double cy, string sFileName, int lRes, Dimensions dm)
+		internal ErrorCodes SaveToImageFile(double cx, double cy, string sFileName, int lRes, Dimensions dm)
 		{
 			int w = (int)Math.Round(Inches(cx, dm, lRes) * lRes), h = (int)Math.Round(Inches(cy, dm, lRes) * lRes);
 			string ext = System.IO.Path.GetExtension(sFileName ?? "").ToLowerInvariant();
@@ -469,7 +469,7 @@ namespace Barcodes.PDF417.Internals
 		/// Puts a cx by cy pixel image of the symbol on the clipboard. The image is kept in
 		/// myBitmap, as a clipboard may read it later, and replaced by the next copy.
 		/// </summary>
-		internal ErrorCodes fz(int cx, int cy)
+		internal ErrorCodes CopyToClipboard(int cx, int cy)
 		{
 			if (cx <= 0 || cy <= 0)
 				return ErrorCodes.EC_INVALIDARG;
@@ -493,12 +493,12 @@ namespace Barcodes.PDF417.Internals
 			}
 		}
 
-		internal ErrorCodes ga(double x, double y, double cx, double cy, Dimensions dm, IntPtr hDC)
+		internal ErrorCodes DrawPDF417ToSize(double x, double y, double cx, double cy, Dimensions dm, IntPtr hDC)
 		{
 			try
 			{
 				using (Graphics g = Graphics.FromHdc(hDC))
-					return ga(x, y, cx, cy, dm, g);
+					return DrawPDF417ToSize(x, y, cx, cy, dm, g);
 			}
 			catch (Exception)
 			{
@@ -510,7 +510,7 @@ namespace Barcodes.PDF417.Internals
 		/// Draws the symbol into the area at x, y of size cx by cy, in dm units of the device. It draws
 		/// in pixels whatever the page unit of gr, which is restored afterwards.
 		/// </summary>
-		internal ErrorCodes ga(double x, double y, double cx, double cy, Dimensions dm, Graphics gr)
+		internal ErrorCodes DrawPDF417ToSize(double x, double y, double cx, double cy, Dimensions dm, Graphics gr)
 		{
 			if (gr == null || cx <= 0 || cy <= 0)
 				return ErrorCodes.EC_INVALIDARG;
@@ -534,7 +534,7 @@ namespace Barcodes.PDF417.Internals
 		/// The size of the symbol with modules xDim wide (in dmIn), in dmOut; pixels use xRes
 		/// across and yRes down.
 		/// </summary>
-		internal ErrorCodes io(double xDim, int xRes, int yRes, Dimensions dmIn, Dimensions dmOut, out double width, out double height)
+		internal ErrorCodes GetPDF417Size(double xDim, int xRes, int yRes, Dimensions dmIn, Dimensions dmOut, out double width, out double height)
 		{
 			width = height = 0;
 			if (xDim <= 0 || xRes <= 0 || yRes <= 0)
@@ -552,7 +552,7 @@ namespace Barcodes.PDF417.Internals
 			return ErrorCodes.Ok;
 		}
 
-		internal string gh(ErrorCodes errCode)
+		internal string GetErrorMessage(ErrorCodes errCode)
 		{
 			switch (errCode)
 			{
