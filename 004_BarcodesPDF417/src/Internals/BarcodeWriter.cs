@@ -29,7 +29,7 @@ namespace Barcodes.PDF417.Internals
 		private int				myHeightOFSegment;
 		private bool			myTruncated;
 		private Color			myColorToFill;
-		private Color			myBackColor;
+		private Color			myForeColor;
 		private bool			myMonochrome;
 		private bool			myDisplayCode;
 		private ErrorCorrectionLevels myErrorCorLev;
@@ -109,10 +109,10 @@ namespace Barcodes.PDF417.Internals
 			myXdimension = 3;
 			myHeightOFSegment = 0;
 			myTruncated = false;
-			// The fill colour defaults to white and the back colour to black. Note that
-			// mySolidBrushC is built from myBackColor and mySolidBrushBC from myColorToFill.
+			// The fill colour defaults to white and the fore colour to black. Note that
+			// mySolidBrushC is built from myForeColor and mySolidBrushBC from myColorToFill.
 			myColorToFill = Color.White;
-			myBackColor = Color.Black;
+			myForeColor = Color.Black;
 			myMonochrome = true;
 			myDisplayCode = false;
 			myErrorCorLev = ErrorCorrectionLevels.eclAuto;
@@ -143,7 +143,7 @@ namespace Barcodes.PDF417.Internals
 			myClusters = new ClusterList(200);
 			mySymbolEncoder = new SymbolEncoder();
 			// The brushes take the colour values as they are at construction.
-			mySolidBrushC = new SolidBrush(myBackColor);
+			mySolidBrushC = new SolidBrush(myForeColor);
 			mySolidBrushBC = new SolidBrush(myColorToFill);
 			myCodewordTables = new CodewordTables();
 			// Runs last, after the clusters, encoder, brushes and tables exist.

@@ -119,12 +119,12 @@ namespace Barcodes.PDF417.Internals
 
 		/// <summary>
 		/// The colour of the bars, drawn with mySolidBrushC, which the constructor builds from
-		/// myBackColor.
+		/// myForeColor.
 		/// </summary>
 		internal Color ForeColor
 		{
-			get { return myBackColor; }
-			set { myBackColor = value; mySolidBrushC.Color = value; }
+			get { return myForeColor; }
+			set { myForeColor = value; mySolidBrushC.Color = value; }
 		}
 
 		internal HorizontalAlignment AlignH
