@@ -116,7 +116,7 @@ namespace Barcodes.PDF417
 			// the args are always EventArgs.Empty, so handlers must read the new state from the
 			// control itself.
 			if (this.dataToEncodeChanged != null)
-				this.dataToEncodeChanged((object) this, System.EventArgs.Empty);
+				this.dataToEncodeChanged(this, System.EventArgs.Empty);
 		}
 
 		[
@@ -140,7 +140,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnCompactionModeChanged()
 		{
 			if (this.compactionModeChanged != null)
-				this.compactionModeChanged((object) this, System.EventArgs.Empty);
+				this.compactionModeChanged(this, System.EventArgs.Empty);
 		}
 	
 		[
@@ -165,7 +165,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnErrorCorrectionLevelChanged()
 		{
 			if (this.errorCorrectionLevelChanged != null)
-				this.errorCorrectionLevelChanged((object) this, System.EventArgs.Empty);
+				this.errorCorrectionLevelChanged(this, System.EventArgs.Empty);
 		}
 		[ 
 		System.ComponentModel.Description(""),	
@@ -189,7 +189,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnDataColumnsChanged()
 		{
 			if (this.dataColumnsChanged != null)
-				this.dataColumnsChanged((object) this, System.EventArgs.Empty);
+				this.dataColumnsChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Browsable(true), 
@@ -213,7 +213,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnDataRowsChanged()
 		{
 			if (this.dataRowsChanged != null)
-				this.dataRowsChanged((object) this, System.EventArgs.Empty);
+				this.dataRowsChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Category("PDF417"),
@@ -236,7 +236,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnCompactPDFChanged()
 		{
 			if (this.compactPDFChanged != null)
-				this.compactPDFChanged((object) this, System.EventArgs.Empty);
+				this.compactPDFChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Category("PDF417"), 
@@ -260,7 +260,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnQuietZoneChanged()
 		{
 			if (this.quietZoneChanged != null)
-				this.quietZoneChanged((object) this, System.EventArgs.Empty);
+				this.quietZoneChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Category("PDF417"), 
@@ -284,7 +284,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnY2XRatioChanged()
 		{
 			if (this.y2XRatioChanged != null)
-				this.y2XRatioChanged((object) this, System.EventArgs.Empty);
+				this.y2XRatioChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Browsable(true), 
@@ -308,7 +308,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnOrientationChanged()
 		{
 			if (this.orientationChanged != null)
-				this.orientationChanged((object) this, System.EventArgs.Empty);
+				this.orientationChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Browsable(true), 
@@ -332,7 +332,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnTransparentChanged()
 		{
 			if (this.transparentChanged != null)
-				this.transparentChanged((object) this, System.EventArgs.Empty);
+				this.transparentChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Browsable(true), 
@@ -356,7 +356,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnAlignHChanged()
 		{
 			if (this.alignHChanged != null)
-				this.alignHChanged((object) this, System.EventArgs.Empty);
+				this.alignHChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Description(""), 
@@ -379,7 +379,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnAlignVChanged()
 		{
 			if (this.alignVChanged != null)
-				this.alignVChanged((object) this, System.EventArgs.Empty);
+				this.alignVChanged(this, System.EventArgs.Empty);
 		}
 	
 		[ 
@@ -404,7 +404,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFChanged()
 		{
 			if (this.macroPDFChanged != null)
-				this.macroPDFChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Category("PDF417"),
@@ -428,7 +428,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFSegmentCountChanged()
 		{
 			if (this.macroPDFSegmentCountChanged != null)
-				this.macroPDFSegmentCountChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFSegmentCountChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Browsable(true), 
@@ -452,7 +452,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFSegmentIdxChanged()
 		{
 			if (this.macroPDFSegmentIdxChanged != null)
-				this.macroPDFSegmentIdxChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFSegmentIdxChanged(this, System.EventArgs.Empty);
 		}
 		[ 
 		System.ComponentModel.Browsable(true), 
@@ -476,7 +476,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFFileIDChanged()
 		{
 			if (this.macroPDFFileIDChanged != null)
-				this.macroPDFFileIDChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFFileIDChanged(this, System.EventArgs.Empty);
 		}
 		[ 
 		System.ComponentModel.Browsable(true), 
@@ -500,7 +500,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFFileNameChanged()
 		{
 			if (this.macroPDFFileNameChanged != null)
-				this.macroPDFFileNameChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFFileNameChanged(this, System.EventArgs.Empty);
 		}
 		[ 
 		System.ComponentModel.Browsable(true), 
@@ -524,7 +524,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFTimeStampChanged()
 		{
 			if (this.macroPDFTimeStampChanged != null)
-				this.macroPDFTimeStampChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFTimeStampChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Localizable(false), 
@@ -548,7 +548,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFSenderChanged()
 		{
 			if (this.macroPDFSenderChanged != null)
-				this.macroPDFSenderChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFSenderChanged(this, System.EventArgs.Empty);
 		}
 		[ 
 		System.ComponentModel.Description(""), 
@@ -572,7 +572,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFAddresseeChanged()
 		{
 			if (this.macroPDFAddresseeChanged != null)
-				this.macroPDFAddresseeChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFAddresseeChanged(this, System.EventArgs.Empty);
 		}
 		[ 
 		System.ComponentModel.Browsable(true), 
@@ -596,7 +596,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFFileSizeChanged()
 		{
 			if (this.macroPDFFileSizeChanged != null)
-				this.macroPDFFileSizeChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFFileSizeChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Browsable(true), 
@@ -620,7 +620,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnMacroPDFChecksumChanged()
 		{
 			if (this.macroPDFChecksumChanged != null)
-				this.macroPDFChecksumChanged((object) this, System.EventArgs.Empty);
+				this.macroPDFChecksumChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Browsable(true), 
@@ -644,7 +644,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnJPEGQualityChanged()
 		{
 			if (this.jpegQualityChanged != null)
-				this.jpegQualityChanged((object) this, System.EventArgs.Empty);
+				this.jpegQualityChanged(this, System.EventArgs.Empty);
 		}
 		[
 		System.ComponentModel.Description(""), 
@@ -668,7 +668,7 @@ namespace Barcodes.PDF417
 		protected virtual void OnFreezeEncodeChanged()
 		{
 			if (this.freezeEncodeChanged != null)
-				this.freezeEncodeChanged((object) this, System.EventArgs.Empty);
+				this.freezeEncodeChanged(this, System.EventArgs.Empty);
 		}
 	
 		/// <summary>
