@@ -6,7 +6,7 @@ namespace Barcodes.PDF417.Internals
 	internal sealed partial class CodewordTables
 	{
 		/// <summary>
-		/// One bit per candidate pattern of the three clusters, in the order calculateElog lists
+		/// One bit per candidate pattern of the three clusters, in the order calculatePatterns lists
 		/// them: a set bit marks a pattern the standard's codeword tables use.
 		/// </summary>
 		private static readonly string PatternSelection =
@@ -37,7 +37,7 @@ namespace Barcodes.PDF417.Internals
 		/// all; its cluster is (b1 - b2 + b3 - b4) mod 9 of the bar widths. Within a cluster the
 		/// standard orders the codewords by their edge-to-edge widths e2+e3 ... e6+e7, then by e1.
 		/// </summary>
-		private void calculateElog()
+		private void calculatePatterns()
 		{
 			byte[] selection = Convert.FromBase64String(PatternSelection);
 			int bit = 0;

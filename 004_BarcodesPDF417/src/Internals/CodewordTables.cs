@@ -18,7 +18,7 @@ namespace Barcodes.PDF417.Internals
 		public CodewordTables()
 		{
 			// Builds the tables once for each instance.
-			calculateElog();
+			calculatePatterns();
 		}
 	}
 }
