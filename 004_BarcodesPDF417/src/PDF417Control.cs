@@ -1316,7 +1316,7 @@ namespace Barcodes.PDF417
 
 
 		/// <summary>
-		/// Quality of JPEG when exporting graphics into clipboard.
+		/// Quality of JPEG when SaveToImageFile writes a .jpg or .jpeg file.
 		/// </summary>
 		[ 
 		System.ComponentModel.Browsable(true), 
@@ -1393,7 +1393,7 @@ namespace Barcodes.PDF417
 		}
 
 		/// <summary>
-		/// Writes barcode as a JPEG image into clipboard. 
+		/// Puts the barcode on the clipboard as a bitmap.
 		/// </summary>
 		/// <param name="cx">Width in [px].</param>
 		/// <param name="cy">Height in [px].</param>
