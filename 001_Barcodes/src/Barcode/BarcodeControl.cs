@@ -622,16 +622,16 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ue;
+                return this.engine.fg().BarText;
             }
             set
             {
                 // Plain string comparison, so a change from null to the empty string counts as a
                 // change.
-                if (this.engine.fg().ue != value)
+                if (this.engine.fg().BarText != value)
                 {
                     // Raised after assignment, so a handler that reads BarText sees the new text.
-                    this.engine.fg().ue = value;
+                    this.engine.fg().BarText = value;
                     this.OnBarTextChanged();
                     this.Invalidate();
                 }
@@ -639,7 +639,7 @@ namespace Barcodes.Barcode
         }
 
         /// <summary>
-        /// The getter reads engine.fg().uf, but the setter writes engine.ud. The comparison and the
+        /// The getter reads engine.fg().BarType, but the setter writes engine.ud. The comparison and the
         /// write use those two members exactly as written.
         /// </summary>
         [CategoryAttribute("Barcode"), LocalizableAttribute(false), DescriptionAttribute(""), BrowsableAttribute(true)]
@@ -647,11 +647,11 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uf;
+                return this.engine.fg().BarType;
             }
             set
             {
-                if (this.engine.fg().uf != value)
+                if (this.engine.fg().BarType != value)
                 {
                     this.engine.ud = value;
                     this.OnBarTypeChanged();
@@ -665,13 +665,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ug;
+                return this.engine.fg().Orientation;
             }
             set
             {
-                if (this.engine.fg().ug != value)
+                if (this.engine.fg().Orientation != value)
                 {
-                    this.engine.fg().ug = value;
+                    this.engine.fg().Orientation = value;
                     this.OnOrientationChanged();
                     this.Invalidate();
                 }
@@ -683,13 +683,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uh;
+                return this.engine.fg().BarAlign;
             }
             set
             {
-                if (this.engine.fg().uh != value)
+                if (this.engine.fg().BarAlign != value)
                 {
-                    this.engine.fg().uh = value;
+                    this.engine.fg().BarAlign = value;
                     this.OnBarAlignChanged();
                     this.Invalidate();
                 }
@@ -701,13 +701,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ui;
+                return this.engine.fg().CalcCheck;
             }
             set
             {
-                if (this.engine.fg().ui != value)
+                if (this.engine.fg().CalcCheck != value)
                 {
-                    this.engine.fg().ui = value;
+                    this.engine.fg().CalcCheck = value;
                     this.OnCalcCheckChanged();
                     this.Invalidate();
                 }
@@ -719,13 +719,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uj;
+                return this.engine.fg().Code128CharSet;
             }
             set
             {
-                if (this.engine.fg().uj != value)
+                if (this.engine.fg().Code128CharSet != value)
                 {
-                    this.engine.fg().uj = value;
+                    this.engine.fg().Code128CharSet = value;
                     this.OnCode128CharSetChanged();
                     this.Invalidate();
                 }
@@ -742,13 +742,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uk;
+                return this.engine.fg().BackColor;
             }
             set
             {
-                if (this.engine.fg().uk != value)
+                if (this.engine.fg().BackColor != value)
                 {
-                    this.engine.fg().uk = value;
+                    this.engine.fg().BackColor = value;
                     // The engine value is set before base, so any handler on the standard
                     // BackColorChanged event that reads BackColor already sees the new colour.
                     base.BackColor = value;
@@ -762,13 +762,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ul;
+                return this.engine.fg().ForeColor;
             }
             set
             {
-                if (this.engine.fg().ul != value)
+                if (this.engine.fg().ForeColor != value)
                 {
-                    this.engine.fg().ul = value;
+                    this.engine.fg().ForeColor = value;
                     base.ForeColor = value;
                     this.Invalidate();
                 }
@@ -780,13 +780,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().um;
+                return this.engine.fg().TextColor;
             }
             set
             {
-                if (this.engine.fg().um != value)
+                if (this.engine.fg().TextColor != value)
                 {
-                    this.engine.fg().um = value;
+                    this.engine.fg().TextColor = value;
                     this.OnTextColorChanged();
                     this.Invalidate();
                 }
@@ -802,13 +802,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().un;
+                return this.engine.fg().Font;
             }
             set
             {
-                if ((object)this.engine.fg().un != (object)value)
+                if ((object)this.engine.fg().Font != (object)value)
                 { 
-                    this.engine.fg().un = value;
+                    this.engine.fg().Font = value;
                     base.Font = value;
                     this.Invalidate();
                 }
@@ -820,13 +820,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uo;
+                return this.engine.fg().Transparent;
             }
             set
             {
-                if (this.engine.fg().uo != value)
+                if (this.engine.fg().Transparent != value)
                 {
-                    this.engine.fg().uo = value;
+                    this.engine.fg().Transparent = value;
                     this.OnTransparentChanged();
                     this.Invalidate();
                 }
@@ -838,13 +838,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().up;
+                return this.engine.fg().TextAlign;
             }
             set
             {
-                if (this.engine.fg().up != value)
+                if (this.engine.fg().TextAlign != value)
                 {
-                    this.engine.fg().up = value;
+                    this.engine.fg().TextAlign = value;
                     this.OnTextAlignChanged();
                     this.Invalidate();
                 }
@@ -856,13 +856,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uq;
+                return this.engine.fg().ShowCheck;
             }
             set
             {
-                if (this.engine.fg().uq != value)
+                if (this.engine.fg().ShowCheck != value)
                 {
-                    this.engine.fg().uq = value;
+                    this.engine.fg().ShowCheck = value;
                     this.OnShowCheckChanged();
                     this.Invalidate();
                 }
@@ -874,13 +874,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ur;
+                return this.engine.fg().ShowGuard;
             }
             set
             {
-                if (this.engine.fg().ur != value)
+                if (this.engine.fg().ShowGuard != value)
                 {
-                    this.engine.fg().ur = value;
+                    this.engine.fg().ShowGuard = value;
                     this.OnShowGuardChanged();
                     this.Invalidate();
                 }
@@ -892,13 +892,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().us;
+                return this.engine.fg().ShowStSt;
             }
             set
             {
-                if (this.engine.fg().us != value)
+                if (this.engine.fg().ShowStSt != value)
                 {
-                    this.engine.fg().us = value;
+                    this.engine.fg().ShowStSt = value;
                     this.OnShowStStChanged();
                     this.Invalidate();
                 }
@@ -910,13 +910,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ut;
+                return this.engine.fg().ShowText;
             }
             set
             {
-                if (this.engine.fg().ut != value)
+                if (this.engine.fg().ShowText != value)
                 {
-                    this.engine.fg().ut = value;
+                    this.engine.fg().ShowText = value;
                     this.OnShowTextChanged();
                     this.Invalidate();
                 }
@@ -928,13 +928,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uu;
+                return this.engine.fg().TextBottomTop;
             }
             set
             {
-                if (this.engine.fg().uu != value)
+                if (this.engine.fg().TextBottomTop != value)
                 {
-                    this.engine.fg().uu = value;
+                    this.engine.fg().TextBottomTop = value;
                     this.OnTextBottomTopChanged();
                     this.Invalidate();
                 }
@@ -946,13 +946,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uv;
+                return this.engine.fg().TxtFullIndents;
             }
             set
             {
-                if (this.engine.fg().uv != value)
+                if (this.engine.fg().TxtFullIndents != value)
                 {
-                    this.engine.fg().uv = value;
+                    this.engine.fg().TxtFullIndents = value;
                     this.OnTxtFullIndentsChanged();
                     this.Invalidate();
                 }
@@ -964,13 +964,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uw;
+                return this.engine.fg().ShowQuietZone;
             }
             set
             {
-                if (this.engine.fg().uw != value)
+                if (this.engine.fg().ShowQuietZone != value)
                 {
-                    this.engine.fg().uw = value;
+                    this.engine.fg().ShowQuietZone = value;
                     this.OnShowQuietZoneChanged();
                     this.Invalidate();
                 }
@@ -982,13 +982,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ux;
+                return this.engine.fg().NonPrintingToTxt;
             }
             set
             {
-                if (this.engine.fg().ux != value)
+                if (this.engine.fg().NonPrintingToTxt != value)
                 {
-                    this.engine.fg().ux = value;
+                    this.engine.fg().NonPrintingToTxt = value;
                     this.OnNonPrintingToTxtChanged();
                     this.Invalidate();
                 }
@@ -1004,13 +1004,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uy;
+                return this.engine.fg().JPEGQuality;
             }
             set
             {
-                if (this.engine.fg().uy != value)
+                if (this.engine.fg().JPEGQuality != value)
                 {
-                    this.engine.fg().uy = value;
+                    this.engine.fg().JPEGQuality = value;
                     this.OnJpegQualityChanged();
                 }
             }
@@ -1024,7 +1024,7 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().uz;
+                return this.engine.fg().IsBarTextOk;
             }
         }
 
@@ -1036,7 +1036,7 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().vb; 
+                return this.engine.fg().MinBarcodeWidth;
             }
         }
 
@@ -1049,13 +1049,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().vc;
+                return this.engine.fg().BarWidthReduction;
             }
             set
             {
-                if (this.engine.fg().vc != value)
+                if (this.engine.fg().BarWidthReduction != value)
                 {
-                    this.engine.fg().vc = value;
+                    this.engine.fg().BarWidthReduction = value;
                     this.OnBarWidthReductionChanged();
                     this.Invalidate();
                 }
@@ -1071,13 +1071,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().vd;
+                return this.engine.fg().Wide2NarrowRatio;
             }
             set
             {
-                if (this.engine.fg().vd != value)
+                if (this.engine.fg().Wide2NarrowRatio != value)
                 {
-                    this.engine.fg().vd = value;
+                    this.engine.fg().Wide2NarrowRatio = value;
                     this.OnWide2NarrowRatioChanged();
                     this.Invalidate();
                 }

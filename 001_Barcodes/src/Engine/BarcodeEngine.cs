@@ -20,13 +20,13 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// Sets BarType, which fg().uf reads back.
+        /// Sets BarType, which fg().BarType reads back.
         /// </summary>
         internal BarcodeTypes ud
         {
             set
             {
-                this.renderer.uf = value;
+                this.renderer.BarType = value;
             }
         }
 
@@ -58,7 +58,7 @@ namespace Barcodes.Engine
                     {
                         using (EncoderParameters ep = new EncoderParameters(1))
                         {
-                            ep.Param[0] = new EncoderParameter(System.Drawing.Imaging.Encoder.Quality, (long)this.renderer.uy);
+                            ep.Param[0] = new EncoderParameter(System.Drawing.Imaging.Encoder.Quality, (long)this.renderer.JPEGQuality);
                             bmp.Save(sFileName, Array.Find(ImageCodecInfo.GetImageEncoders(), c => c.FormatID == ImageFormat.Jpeg.Guid), ep);
                         }
                     }
@@ -196,7 +196,7 @@ namespace Barcodes.Engine
             {
                 return ErrorCodes.EC_INVALIDSIZE;
             }
-            int min = this.renderer.vb;
+            int min = this.renderer.MinBarcodeWidth;
             if (min == 0)
             {
                 return ErrorCodes.EC_INVALIDDATATOENCODE;
@@ -213,7 +213,7 @@ namespace Barcodes.Engine
             Bitmap bmp = new Bitmap(w, h, PixelFormat.Format32bppArgb);
             using (Graphics g = Graphics.FromImage(bmp))
             {
-                if (this.renderer.uo && !keepAlpha)
+                if (this.renderer.Transparent && !keepAlpha)
                 {
                     g.Clear(Color.White);
                 }

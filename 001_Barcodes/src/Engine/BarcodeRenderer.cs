@@ -19,41 +19,41 @@ namespace Barcodes.Engine
         private const int BearerModules = 3;
         private const string ControlNames = "NUL SOH STX ETX EOT ENQ ACK BEL BS HT LF VT FF CR SO SI DLE DC1 DC2 DC3 DC4 NAK SYN ETB CAN EM SUB ESC FS GS RS US";
 
-        internal string ue = "012345678912";                                // BarText
-        internal BarcodeTypes uf = BarcodeTypes.EAN13;                      // BarType
-        internal Orientations ug = Orientations.Degrees0;                   // Orientation
-        internal BarAlignment uh = BarAlignment.BarCenter;                  // BarAlign
-        internal bool ui = true;                                            // CalcCheck
-        internal Code128CharSets uj = Code128CharSets.C128Auto;             // Code128CharSet
-        internal Color uk = Color.White;                                    // BackColor
-        internal Color ul = Color.Black;                                    // ForeColor
-        internal Color um = Color.Black;                                    // TextColor
-        internal Font un = new Font("Arial", 10f);                          // Font
-        internal bool uo;                                                   // Transparent
+        internal string BarText = "012345678912";
+        internal BarcodeTypes BarType = BarcodeTypes.EAN13;
+        internal Orientations Orientation = Orientations.Degrees0;
+        internal BarAlignment BarAlign = BarAlignment.BarCenter;
+        internal bool CalcCheck = true;
+        internal Code128CharSets Code128CharSet = Code128CharSets.C128Auto;
+        internal Color BackColor = Color.White;
+        internal Color ForeColor = Color.Black;
+        internal Color TextColor = Color.Black;
+        internal Font Font = new Font("Arial", 10f);
+        internal bool Transparent;
         /// <summary>
-        /// TextAlign. The EAN layouts, for EAN/UPC symbols (others centre their text): TxtEAN1 one
+        /// The EAN layouts, for EAN/UPC symbols (others centre their text): TxtEAN1 one
         /// line centred under the symbol; TxtEAN2 the standard one, each digit under its symbol
         /// character between the guard bars, the first digit of EAN-13, UPC-A and UPC-E left of the
         /// symbol and the UPC-A and UPC-E check digit right of it; TxtEAN3 as TxtEAN2, with the quiet
         /// zone marks of EAN-13 ('>') and EAN-8 ('<' and '>') when quiet zones are shown.
         /// </summary>
-        internal TextAlignment up = TextAlignment.TxtEAN2;
-        internal bool uq = true;                                            // ShowCheck
-        internal bool ur = true;                                            // ShowGuard
-        internal bool us;                                                   // ShowStSt
-        internal bool ut = true;                                            // ShowText
-        internal bool uu = true;                                            // TextBottomTop: true puts the text below the bars
-        internal bool uv = true;                                            // TxtFullIndents
-        internal bool uw = true;                                            // ShowQuietZone
-        internal bool ux = true;                                            // NonPrintingToTxt
-        internal int uy = 100;                                              // JPEGQuality
-        internal int vc;                                                    // BarWidthReduction, percent of a module
-        internal double vd = 3d;                                            // Wide2NarrowRatio
+        internal TextAlignment TextAlign = TextAlignment.TxtEAN2;
+        internal bool ShowCheck = true;
+        internal bool ShowGuard = true;
+        internal bool ShowStSt;
+        internal bool ShowText = true;
+        internal bool TextBottomTop = true;                                 // true puts the text below the bars
+        internal bool TxtFullIndents = true;
+        internal bool ShowQuietZone = true;
+        internal bool NonPrintingToTxt = true;
+        internal int JPEGQuality = 100;
+        internal int BarWidthReduction;                                     // percent of a module
+        internal double Wide2NarrowRatio = 3d;
 
         /// <summary>
-        /// IsBarTextOk: whether BarText can be encoded in BarType.
+        /// Whether BarText can be encoded in BarType.
         /// </summary>
-        internal bool uz
+        internal bool IsBarTextOk
         {
             get
             {
@@ -62,10 +62,10 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// MinBarcodeWidth: the width in pixels at one pixel a module, or 0 when the text cannot be
+        /// The width in pixels at one pixel a module, or 0 when the text cannot be
         /// encoded.
         /// </summary>
-        internal int vb
+        internal int MinBarcodeWidth
         {
             get
             {
@@ -78,7 +78,7 @@ namespace Barcodes.Engine
         {
             get
             {
-                return this.ug == Orientations.Degrees90 || this.ug == Orientations.Degrees270;
+                return this.Orientation == Orientations.Degrees90 || this.Orientation == Orientations.Degrees270;
             }
         }
 
@@ -88,21 +88,21 @@ namespace Barcodes.Engine
         /// </summary>
         internal BarPattern Encode()
         {
-            string text = this.ue ?? "";
+            string text = this.BarText ?? "";
             BarPattern p;
-            switch (this.uf)
+            switch (this.BarType)
             {
                 case BarcodeTypes.Code128:
-                    p = Code128Encoder.Encode(text, this.uj);
+                    p = Code128Encoder.Encode(text, this.Code128CharSet);
                     break;
                 case BarcodeTypes.UCCEAN128:
                     p = Code128Encoder.EncodeGs1(text);
                     break;
                 case BarcodeTypes.SSCC18:
-                    p = Code128Encoder.EncodeGs1Number("00", 18, text, this.ui, this.uq);
+                    p = Code128Encoder.EncodeGs1Number("00", 18, text, this.CalcCheck, this.ShowCheck);
                     break;
                 case BarcodeTypes.EAN14:
-                    p = Code128Encoder.EncodeGs1Number("01", 14, text, this.ui, this.uq);
+                    p = Code128Encoder.EncodeGs1Number("01", 14, text, this.CalcCheck, this.ShowCheck);
                     break;
                 case BarcodeTypes.EAN8:
                 case BarcodeTypes.EAN13:
@@ -110,10 +110,10 @@ namespace Barcodes.Engine
                 case BarcodeTypes.UPCE:
                 case BarcodeTypes.EANAdd2:
                 case BarcodeTypes.EANAdd5:
-                    p = EanUpcEncoder.Encode(this.uf, text, this.ui, this.uq);
+                    p = EanUpcEncoder.Encode(this.BarType, text, this.CalcCheck, this.ShowCheck);
                     break;
                 default:
-                    p = LinearSymbologies.Encode(this.uf, text, this.ui, this.uq, this.us, this.vd);
+                    p = LinearSymbologies.Encode(this.BarType, text, this.CalcCheck, this.ShowCheck, this.ShowStSt, this.Wide2NarrowRatio);
                     break;
             }
             if (p != null)
@@ -138,7 +138,7 @@ namespace Barcodes.Engine
                 {
                     sb.Append(c);
                 }
-                else if (this.ux)
+                else if (this.NonPrintingToTxt)
                 {
                     sb.Append('<').Append(name).Append('>');
                 }
@@ -151,12 +151,12 @@ namespace Barcodes.Engine
         /// </summary>
         private int Outside()
         {
-            bool upc = this.uf == BarcodeTypes.UPCA || this.uf == BarcodeTypes.UPCE;
-            if (!this.ut || this.up != TextAlignment.TxtEAN2 && this.up != TextAlignment.TxtEAN3 || !upc && this.uf != BarcodeTypes.EAN13)
+            bool upc = this.BarType == BarcodeTypes.UPCA || this.BarType == BarcodeTypes.UPCE;
+            if (!this.ShowText || this.TextAlign != TextAlignment.TxtEAN2 && this.TextAlign != TextAlignment.TxtEAN3 || !upc && this.BarType != BarcodeTypes.EAN13)
             {
                 return 0;
             }
-            return upc && this.uq ? 3 : 1;
+            return upc && this.ShowCheck ? 3 : 1;
         }
 
         /// <summary>
@@ -166,9 +166,9 @@ namespace Barcodes.Engine
         private void Margins(BarPattern p, out double left, out double right)
         {
             int outside = this.Outside();
-            double bearer = p.Bearer && this.uw ? BearerModules : 0;
-            left = Math.Max(this.uw ? p.QuietLeft : 0, (outside & 1) * 8) + bearer;
-            right = Math.Max(this.uw ? p.QuietRight : 0, (outside & 2) * 4) + bearer;
+            double bearer = p.Bearer && this.ShowQuietZone ? BearerModules : 0;
+            left = Math.Max(this.ShowQuietZone ? p.QuietLeft : 0, (outside & 1) * 8) + bearer;
+            right = Math.Max(this.ShowQuietZone ? p.QuietRight : 0, (outside & 2) * 4) + bearer;
         }
 
         /// <summary>
@@ -250,9 +250,9 @@ namespace Barcodes.Engine
 
         internal void Draw(Graphics g, RectangleF rc, double fontScale)
         {
-            if (!this.uo)
+            if (!this.Transparent)
             {
-                using (Brush back = new SolidBrush(this.uk))
+                using (Brush back = new SolidBrush(this.BackColor))
                 {
                     g.FillRectangle(back, rc);
                 }
@@ -265,19 +265,19 @@ namespace Barcodes.Engine
             bool turned = this.Turned;
             double ppu = DevicePixels(g, turned);
             float w = turned ? rc.Height : rc.Width, h = turned ? rc.Width : rc.Height;
-            Font font = fontScale == 1d ? this.un : new Font(this.un.FontFamily, (float)(this.un.Size * fontScale), this.un.Style, this.un.Unit);
+            Font font = fontScale == 1d ? this.Font : new Font(this.Font.FontFamily, (float)(this.Font.Size * fontScale), this.Font.Style, this.Font.Unit);
             GraphicsState state = g.Save();
             try
             {
                 g.TranslateTransform(rc.X + rc.Width / 2f, rc.Y + rc.Height / 2f);
-                g.RotateTransform((float)this.ug);
+                g.RotateTransform((float)this.Orientation);
                 g.TranslateTransform(-w / 2f, -h / 2f);
                 this.DrawSymbol(g, p, w, h, ppu, font);
             }
             finally
             {
                 g.Restore(state);
-                if (font != this.un)
+                if (font != this.Font)
                 {
                     font.Dispose();
                 }
@@ -298,9 +298,9 @@ namespace Barcodes.Engine
             {
                 x = Math.Floor(x * ppu + 1e-6) / ppu;
             }
-            BarAlignment align = this.uh;
+            BarAlignment align = this.BarAlign;
             // Alignment is on the screen: turned by 180 or 270 degrees the symbol's left is on the right or bottom.
-            if (this.ug == Orientations.Degrees180 || this.ug == Orientations.Degrees270)
+            if (this.Orientation == Orientations.Degrees180 || this.Orientation == Orientations.Degrees270)
             {
                 align = align == BarAlignment.BarLeft ? BarAlignment.BarRight : align == BarAlignment.BarRight ? BarAlignment.BarLeft : align;
             }
@@ -308,19 +308,19 @@ namespace Barcodes.Engine
             double frame = align == BarAlignment.BarLeft ? 0 : align == BarAlignment.BarRight ? free : free / 2;
             frame = snap ? Math.Floor(frame * ppu + 0.5) / ppu : frame;
             double x0 = frame + left * x, x1 = x0 + bars * x;
-            string text = this.ut ? p.Text : "";
+            string text = this.ShowText ? p.Text : "";
             double th = text.Length > 0 ? font.GetHeight(g.DpiY) / ppu : 0;
             double bw = p.Bearer ? BearerModules * x : 0, top = bw, bottom = h - th - bw;
             List<double> areas = Areas(p);
-            bool eanText = th > 0 && areas.Count > 0 && (this.up == TextAlignment.TxtEAN2 || this.up == TextAlignment.TxtEAN3);
+            bool eanText = th > 0 && areas.Count > 0 && (this.TextAlign == TextAlignment.TxtEAN2 || this.TextAlign == TextAlignment.TxtEAN3);
             // Normal bars end at barEnd; guard bars reach into the EAN text, or 5 modules further otherwise.
             double barEnd = bottom, guardEnd = eanText ? bottom + th / 2 : bottom;
-            if (!eanText && this.ur && p.Heights.Contains(BarPattern.HGuard))
+            if (!eanText && this.ShowGuard && p.Heights.Contains(BarPattern.HGuard))
             {
                 barEnd = bottom - Math.Min(5 * x, (bottom - top) / 10);
             }
-            double shortTop = barEnd - (barEnd - top) * 0.4, red = this.vc * x / 200;
-            using (Brush fore = new SolidBrush(this.ul))
+            double shortTop = barEnd - (barEnd - top) * 0.4, red = this.BarWidthReduction * x / 200;
+            using (Brush fore = new SolidBrush(this.ForeColor))
             {
                 void Fill(double l, double t, double r, double b)
                 {
@@ -329,7 +329,7 @@ namespace Barcodes.Engine
                         l = Math.Floor(l * ppu + 0.5) / ppu;
                         r = Math.Max(Math.Floor(r * ppu + 0.5), l * ppu + 1) / ppu;
                     }
-                    g.FillRectangle(fore, (float)l, (float)(this.uu ? t : h - b), (float)(r - l), (float)(b - t));
+                    g.FillRectangle(fore, (float)l, (float)(this.TextBottomTop ? t : h - b), (float)(r - l), (float)(b - t));
                 }
 
                 double pos = x0;
@@ -338,7 +338,7 @@ namespace Barcodes.Engine
                     int kind = (int)p.Heights[i];
                     if (i % 2 == 0)
                     {
-                        Fill(pos + red, kind == BarPattern.HShort ? shortTop : top, pos + (double)p.Widths[i] * x - red, kind == BarPattern.HGuard && this.ur ? guardEnd : barEnd);
+                        Fill(pos + red, kind == BarPattern.HShort ? shortTop : top, pos + (double)p.Widths[i] * x - red, kind == BarPattern.HGuard && this.ShowGuard ? guardEnd : barEnd);
                     }
                 }
                 if (p.Bearer)
@@ -346,7 +346,7 @@ namespace Barcodes.Engine
                     double end = frame + (bars + left + right) * x;
                     Fill(frame, 0, end, bw);
                     Fill(frame, bottom, end, bottom + bw);
-                    if (this.uw)
+                    if (this.ShowQuietZone)
                     {
                         Fill(frame, 0, frame + bw, bottom + bw);
                         Fill(end - bw, 0, end, bottom + bw);
@@ -355,7 +355,7 @@ namespace Barcodes.Engine
             }
             if (th > 0)
             {
-                this.DrawText(g, text, font, (float)(font.SizeInPoints * g.DpiY / 72 / ppu), (float)(this.uu ? h - th : 0), x0, x1, x, eanText ? areas : null);
+                this.DrawText(g, text, font, (float)(font.SizeInPoints * g.DpiY / 72 / ppu), (float)(this.TextBottomTop ? h - th : 0), x0, x1, x, eanText ? areas : null);
             }
         }
 
@@ -366,7 +366,7 @@ namespace Barcodes.Engine
         /// </summary>
         private void DrawText(Graphics g, string text, Font font, float em, float y, double x0, double x1, double x, List<double> areas)
         {
-            using (Brush brush = new SolidBrush(this.um))
+            using (Brush brush = new SolidBrush(this.TextColor))
             using (StringFormat sf = new StringFormat(StringFormat.GenericTypographic))
             {
                 sf.FormatFlags |= StringFormatFlags.NoWrap | StringFormatFlags.NoClip | StringFormatFlags.MeasureTrailingSpaces;
@@ -414,30 +414,30 @@ namespace Barcodes.Engine
                             Put(text.Substring(c++, 1), x0 + areas[k] * x + (j + 0.5) * cell, StringAlignment.Center);
                         }
                     }
-                    if (this.up == TextAlignment.TxtEAN3 && this.uw && (this.uf == BarcodeTypes.EAN13 || this.uf == BarcodeTypes.EAN8))
+                    if (this.TextAlign == TextAlignment.TxtEAN3 && this.ShowQuietZone && (this.BarType == BarcodeTypes.EAN13 || this.BarType == BarcodeTypes.EAN8))
                     {
                         Put(">", x1 + 4 * x, StringAlignment.Center);
-                        if (this.uf == BarcodeTypes.EAN8)
+                        if (this.BarType == BarcodeTypes.EAN8)
                         {
                             Put("<", x0 - 4 * x, StringAlignment.Center);
                         }
                     }
                 }
-                else if (this.up == TextAlignment.TxtLeft)
+                else if (this.TextAlign == TextAlignment.TxtLeft)
                 {
                     Put(text, x0, StringAlignment.Near);
                 }
-                else if (this.up == TextAlignment.TxtRight)
+                else if (this.TextAlign == TextAlignment.TxtRight)
                 {
                     Put(text, x1, StringAlignment.Far);
                 }
-                else if (this.up == TextAlignment.TxtFull)
+                else if (this.TextAlign == TextAlignment.TxtFull)
                 {
                     // The characters evenly spaced over the bars: in equal cells with indents, else
                     // the first and last flush with the ends.
                     int n = text.Length;
                     double a = x0, b = x1;
-                    if (this.uv)
+                    if (this.TxtFullIndents)
                     {
                         a += (x1 - x0) / n / 2;
                         b -= (x1 - x0) / n / 2;
