@@ -77,7 +77,7 @@ namespace Barcodes.Barcode
         {
             // This call must fill the whole client area, because the Opaque style means no
             // background was painted beforehand.
-            this.engine.fg().jv(pe.Graphics, this.ClientRectangle, 1d);
+            this.engine.GetRenderer().jv(pe.Graphics, this.ClientRectangle, 1d);
 
             // The base call comes after drawing, so Paint handlers attached by users draw on top
             // of the barcode.
@@ -622,16 +622,16 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().BarText;
+                return this.engine.GetRenderer().BarText;
             }
             set
             {
                 // Plain string comparison, so a change from null to the empty string counts as a
                 // change.
-                if (this.engine.fg().BarText != value)
+                if (this.engine.GetRenderer().BarText != value)
                 {
                     // Raised after assignment, so a handler that reads BarText sees the new text.
-                    this.engine.fg().BarText = value;
+                    this.engine.GetRenderer().BarText = value;
                     this.OnBarTextChanged();
                     this.Invalidate();
                 }
@@ -639,21 +639,20 @@ namespace Barcodes.Barcode
         }
 
         /// <summary>
-        /// The getter reads engine.fg().BarType, but the setter writes engine.ud. The comparison and the
-        /// write use those two members exactly as written.
+        /// The getter reads engine.GetRenderer().BarType, but the setter writes engine.BarType.
         /// </summary>
         [CategoryAttribute("Barcode"), LocalizableAttribute(false), DescriptionAttribute(""), BrowsableAttribute(true)]
         public BarcodeTypes BarType
         {
             get
             {
-                return this.engine.fg().BarType;
+                return this.engine.GetRenderer().BarType;
             }
             set
             {
-                if (this.engine.fg().BarType != value)
+                if (this.engine.GetRenderer().BarType != value)
                 {
-                    this.engine.ud = value;
+                    this.engine.BarType = value;
                     this.OnBarTypeChanged();
                     this.Invalidate();
                 }
@@ -665,13 +664,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().Orientation;
+                return this.engine.GetRenderer().Orientation;
             }
             set
             {
-                if (this.engine.fg().Orientation != value)
+                if (this.engine.GetRenderer().Orientation != value)
                 {
-                    this.engine.fg().Orientation = value;
+                    this.engine.GetRenderer().Orientation = value;
                     this.OnOrientationChanged();
                     this.Invalidate();
                 }
@@ -683,13 +682,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().BarAlign;
+                return this.engine.GetRenderer().BarAlign;
             }
             set
             {
-                if (this.engine.fg().BarAlign != value)
+                if (this.engine.GetRenderer().BarAlign != value)
                 {
-                    this.engine.fg().BarAlign = value;
+                    this.engine.GetRenderer().BarAlign = value;
                     this.OnBarAlignChanged();
                     this.Invalidate();
                 }
@@ -701,13 +700,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().CalcCheck;
+                return this.engine.GetRenderer().CalcCheck;
             }
             set
             {
-                if (this.engine.fg().CalcCheck != value)
+                if (this.engine.GetRenderer().CalcCheck != value)
                 {
-                    this.engine.fg().CalcCheck = value;
+                    this.engine.GetRenderer().CalcCheck = value;
                     this.OnCalcCheckChanged();
                     this.Invalidate();
                 }
@@ -719,13 +718,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().Code128CharSet;
+                return this.engine.GetRenderer().Code128CharSet;
             }
             set
             {
-                if (this.engine.fg().Code128CharSet != value)
+                if (this.engine.GetRenderer().Code128CharSet != value)
                 {
-                    this.engine.fg().Code128CharSet = value;
+                    this.engine.GetRenderer().Code128CharSet = value;
                     this.OnCode128CharSetChanged();
                     this.Invalidate();
                 }
@@ -742,13 +741,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().BackColor;
+                return this.engine.GetRenderer().BackColor;
             }
             set
             {
-                if (this.engine.fg().BackColor != value)
+                if (this.engine.GetRenderer().BackColor != value)
                 {
-                    this.engine.fg().BackColor = value;
+                    this.engine.GetRenderer().BackColor = value;
                     // The engine value is set before base, so any handler on the standard
                     // BackColorChanged event that reads BackColor already sees the new colour.
                     base.BackColor = value;
@@ -762,13 +761,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ForeColor;
+                return this.engine.GetRenderer().ForeColor;
             }
             set
             {
-                if (this.engine.fg().ForeColor != value)
+                if (this.engine.GetRenderer().ForeColor != value)
                 {
-                    this.engine.fg().ForeColor = value;
+                    this.engine.GetRenderer().ForeColor = value;
                     base.ForeColor = value;
                     this.Invalidate();
                 }
@@ -780,13 +779,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().TextColor;
+                return this.engine.GetRenderer().TextColor;
             }
             set
             {
-                if (this.engine.fg().TextColor != value)
+                if (this.engine.GetRenderer().TextColor != value)
                 {
-                    this.engine.fg().TextColor = value;
+                    this.engine.GetRenderer().TextColor = value;
                     this.OnTextColorChanged();
                     this.Invalidate();
                 }
@@ -802,13 +801,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().Font;
+                return this.engine.GetRenderer().Font;
             }
             set
             {
-                if ((object)this.engine.fg().Font != (object)value)
+                if ((object)this.engine.GetRenderer().Font != (object)value)
                 { 
-                    this.engine.fg().Font = value;
+                    this.engine.GetRenderer().Font = value;
                     base.Font = value;
                     this.Invalidate();
                 }
@@ -820,13 +819,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().Transparent;
+                return this.engine.GetRenderer().Transparent;
             }
             set
             {
-                if (this.engine.fg().Transparent != value)
+                if (this.engine.GetRenderer().Transparent != value)
                 {
-                    this.engine.fg().Transparent = value;
+                    this.engine.GetRenderer().Transparent = value;
                     this.OnTransparentChanged();
                     this.Invalidate();
                 }
@@ -838,13 +837,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().TextAlign;
+                return this.engine.GetRenderer().TextAlign;
             }
             set
             {
-                if (this.engine.fg().TextAlign != value)
+                if (this.engine.GetRenderer().TextAlign != value)
                 {
-                    this.engine.fg().TextAlign = value;
+                    this.engine.GetRenderer().TextAlign = value;
                     this.OnTextAlignChanged();
                     this.Invalidate();
                 }
@@ -856,13 +855,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ShowCheck;
+                return this.engine.GetRenderer().ShowCheck;
             }
             set
             {
-                if (this.engine.fg().ShowCheck != value)
+                if (this.engine.GetRenderer().ShowCheck != value)
                 {
-                    this.engine.fg().ShowCheck = value;
+                    this.engine.GetRenderer().ShowCheck = value;
                     this.OnShowCheckChanged();
                     this.Invalidate();
                 }
@@ -874,13 +873,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ShowGuard;
+                return this.engine.GetRenderer().ShowGuard;
             }
             set
             {
-                if (this.engine.fg().ShowGuard != value)
+                if (this.engine.GetRenderer().ShowGuard != value)
                 {
-                    this.engine.fg().ShowGuard = value;
+                    this.engine.GetRenderer().ShowGuard = value;
                     this.OnShowGuardChanged();
                     this.Invalidate();
                 }
@@ -892,13 +891,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ShowStSt;
+                return this.engine.GetRenderer().ShowStSt;
             }
             set
             {
-                if (this.engine.fg().ShowStSt != value)
+                if (this.engine.GetRenderer().ShowStSt != value)
                 {
-                    this.engine.fg().ShowStSt = value;
+                    this.engine.GetRenderer().ShowStSt = value;
                     this.OnShowStStChanged();
                     this.Invalidate();
                 }
@@ -910,13 +909,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ShowText;
+                return this.engine.GetRenderer().ShowText;
             }
             set
             {
-                if (this.engine.fg().ShowText != value)
+                if (this.engine.GetRenderer().ShowText != value)
                 {
-                    this.engine.fg().ShowText = value;
+                    this.engine.GetRenderer().ShowText = value;
                     this.OnShowTextChanged();
                     this.Invalidate();
                 }
@@ -928,13 +927,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().TextBottomTop;
+                return this.engine.GetRenderer().TextBottomTop;
             }
             set
             {
-                if (this.engine.fg().TextBottomTop != value)
+                if (this.engine.GetRenderer().TextBottomTop != value)
                 {
-                    this.engine.fg().TextBottomTop = value;
+                    this.engine.GetRenderer().TextBottomTop = value;
                     this.OnTextBottomTopChanged();
                     this.Invalidate();
                 }
@@ -946,13 +945,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().TxtFullIndents;
+                return this.engine.GetRenderer().TxtFullIndents;
             }
             set
             {
-                if (this.engine.fg().TxtFullIndents != value)
+                if (this.engine.GetRenderer().TxtFullIndents != value)
                 {
-                    this.engine.fg().TxtFullIndents = value;
+                    this.engine.GetRenderer().TxtFullIndents = value;
                     this.OnTxtFullIndentsChanged();
                     this.Invalidate();
                 }
@@ -964,13 +963,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().ShowQuietZone;
+                return this.engine.GetRenderer().ShowQuietZone;
             }
             set
             {
-                if (this.engine.fg().ShowQuietZone != value)
+                if (this.engine.GetRenderer().ShowQuietZone != value)
                 {
-                    this.engine.fg().ShowQuietZone = value;
+                    this.engine.GetRenderer().ShowQuietZone = value;
                     this.OnShowQuietZoneChanged();
                     this.Invalidate();
                 }
@@ -982,13 +981,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().NonPrintingToTxt;
+                return this.engine.GetRenderer().NonPrintingToTxt;
             }
             set
             {
-                if (this.engine.fg().NonPrintingToTxt != value)
+                if (this.engine.GetRenderer().NonPrintingToTxt != value)
                 {
-                    this.engine.fg().NonPrintingToTxt = value;
+                    this.engine.GetRenderer().NonPrintingToTxt = value;
                     this.OnNonPrintingToTxtChanged();
                     this.Invalidate();
                 }
@@ -1004,13 +1003,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().JPEGQuality;
+                return this.engine.GetRenderer().JPEGQuality;
             }
             set
             {
-                if (this.engine.fg().JPEGQuality != value)
+                if (this.engine.GetRenderer().JPEGQuality != value)
                 {
-                    this.engine.fg().JPEGQuality = value;
+                    this.engine.GetRenderer().JPEGQuality = value;
                     this.OnJpegQualityChanged();
                 }
             }
@@ -1024,7 +1023,7 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().IsBarTextOk;
+                return this.engine.GetRenderer().IsBarTextOk;
             }
         }
 
@@ -1036,7 +1035,7 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().MinBarcodeWidth;
+                return this.engine.GetRenderer().MinBarcodeWidth;
             }
         }
 
@@ -1049,13 +1048,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().BarWidthReduction;
+                return this.engine.GetRenderer().BarWidthReduction;
             }
             set
             {
-                if (this.engine.fg().BarWidthReduction != value)
+                if (this.engine.GetRenderer().BarWidthReduction != value)
                 {
-                    this.engine.fg().BarWidthReduction = value;
+                    this.engine.GetRenderer().BarWidthReduction = value;
                     this.OnBarWidthReductionChanged();
                     this.Invalidate();
                 }
@@ -1071,13 +1070,13 @@ namespace Barcodes.Barcode
         {
             get
             {
-                return this.engine.fg().Wide2NarrowRatio;
+                return this.engine.GetRenderer().Wide2NarrowRatio;
             }
             set
             {
-                if (this.engine.fg().Wide2NarrowRatio != value)
+                if (this.engine.GetRenderer().Wide2NarrowRatio != value)
                 {
-                    this.engine.fg().Wide2NarrowRatio = value;
+                    this.engine.GetRenderer().Wide2NarrowRatio = value;
                     this.OnWide2NarrowRatioChanged();
                     this.Invalidate();
                 }

@@ -7,22 +7,22 @@ using Barcodes.Barcode;
 namespace Barcodes.Engine
 {
     /// <summary>
-    /// Behind BarcodeControl: holds the settings (fg) and puts the symbol into image files, on the
+    /// Behind BarcodeControl: holds the settings (its renderer) and puts the symbol into image files, on the
     /// clipboard and onto any Graphics at a given size.
     /// </summary>
     internal sealed class BarcodeEngine
     {
         private BarcodeRenderer renderer = new BarcodeRenderer();
 
-        internal BarcodeRenderer fg()
+        internal BarcodeRenderer GetRenderer()
         {
             return this.renderer;
         }
 
         /// <summary>
-        /// Sets BarType, which fg().BarType reads back.
+        /// Sets BarType, which GetRenderer().BarType reads back.
         /// </summary>
-        internal BarcodeTypes ud
+        internal BarcodeTypes BarType
         {
             set
             {
