@@ -77,7 +77,7 @@ namespace Barcodes.Barcode
         {
             // This call must fill the whole client area, because the Opaque style means no
             // background was painted beforehand.
-            this.engine.GetRenderer().jv(pe.Graphics, this.ClientRectangle, 1d);
+            this.engine.GetRenderer().Paint(pe.Graphics, this.ClientRectangle, 1d);
 
             // The base call comes after drawing, so Paint handlers attached by users draw on top
             // of the barcode.
@@ -1090,12 +1090,12 @@ namespace Barcodes.Barcode
         /// </summary>
         public ErrorCodes SaveToImageFile(double cx, double cy, string sFileName, int lRes, Dimensions dm)
         {
-            return this.engine.fi(cx, cy, sFileName, lRes, dm);
+            return this.engine.SaveToImageFile(cx, cy, sFileName, lRes, dm);
         }
 
         public ErrorCodes CopyToClipboard(int cx, int cy)
         {
-            return this.engine.fj(cx, cy);
+            return this.engine.CopyToClipboard(cx, cy);
         }
 
         /// <summary>
@@ -1104,12 +1104,12 @@ namespace Barcodes.Barcode
         /// </summary>
         public ErrorCodes DrawBarcodeToSize(double x, double y, double cx, double cy, Dimensions dm, IntPtr hDC)
         {
-            return this.engine.fk(x, y, cx, cy, dm, hDC);
+            return this.engine.DrawBarcodeToSize(x, y, cx, cy, dm, hDC);
         }
 
         public ErrorCodes DrawBarcodeToSize(double x, double y, double cx, double cy, Dimensions dm, Graphics gr)
         {
-            return this.engine.fk(x, y, cx, cy, dm, gr);
+            return this.engine.DrawBarcodeToSize(x, y, cx, cy, dm, gr);
         }
 
         /// <summary>
@@ -1118,7 +1118,7 @@ namespace Barcodes.Barcode
         /// </summary>
         public ErrorCodes GetBarcodeWidth(double lModule, int xRes, int yRes, Dimensions dmIn, Dimensions dmOut, out double width)
         {
-            return this.engine.fn(lModule, xRes, yRes, dmIn, dmOut, out width);
+            return this.engine.GetBarcodeWidth(lModule, xRes, yRes, dmIn, dmOut, out width);
         }
 
         public string About()

@@ -31,10 +31,10 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// SaveToImageFile: cx by cy in dm at lRes dots per inch; the format follows the extension
+        /// Saves the symbol, cx by cy in dm at lRes dots per inch; the format follows the extension
         /// (bmp, png, gif, jpg/jpeg at JPEGQuality, tif/tiff).
         /// </summary>
-        internal ErrorCodes fi(double cx, double cy, string sFileName, int lRes, Dimensions dm)
+        internal ErrorCodes SaveToImageFile(double cx, double cy, string sFileName, int lRes, Dimensions dm)
         {
             int dot = sFileName == null ? -1 : sFileName.LastIndexOf('.');
             string ext = dot < 0 ? "" : sFileName.Substring(dot).ToLowerInvariant();
@@ -76,9 +76,9 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// CopyToClipboard: a bitmap of cx by cy pixels.
+        /// A bitmap of cx by cy pixels on the clipboard.
         /// </summary>
-        internal ErrorCodes fj(int cx, int cy)
+        internal ErrorCodes CopyToClipboard(int cx, int cy)
         {
             ErrorCodes ec = this.Check(cx, cy);
             if (ec != ErrorCodes.EC_OK)
@@ -98,9 +98,9 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// DrawBarcodeToSize on a device context.
+        /// As below, on a device context.
         /// </summary>
-        internal ErrorCodes fk(double x, double y, double cx, double cy, Dimensions dm, IntPtr hDC)
+        internal ErrorCodes DrawBarcodeToSize(double x, double y, double cx, double cy, Dimensions dm, IntPtr hDC)
         {
             if (hDC == IntPtr.Zero)
             {
@@ -110,7 +110,7 @@ namespace Barcodes.Engine
             {
                 using (Graphics gr = Graphics.FromHdc(hDC))
                 {
-                    return this.fk(x, y, cx, cy, dm, gr);
+                    return this.DrawBarcodeToSize(x, y, cx, cy, dm, gr);
                 }
             }
             catch (Exception)
@@ -120,11 +120,11 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// DrawBarcodeToSize: at x, y, cx by cy in dm, pixels being the device's. It draws in points,
+        /// At x, y, cx by cy in dm, pixels being the device's. It draws in points,
         /// whatever the page unit of gr, because display units are pixels on screens but hundredths
         /// of an inch on printers.
         /// </summary>
-        internal ErrorCodes fk(double x, double y, double cx, double cy, Dimensions dm, Graphics gr)
+        internal ErrorCodes DrawBarcodeToSize(double x, double y, double cx, double cy, Dimensions dm, Graphics gr)
         {
             if (gr == null || !Enum.IsDefined(typeof(Dimensions), dm))
             {
@@ -157,10 +157,10 @@ namespace Barcodes.Engine
         }
 
         /// <summary>
-        /// GetBarcodeWidth: the whole width of the symbol when each module is lModule (dmIn) wide,
+        /// The whole width of the symbol when each module is lModule (dmIn) wide,
         /// rounded to whole pixels at the resolution along the symbol (xRes, or yRes when turned).
         /// </summary>
-        internal ErrorCodes fn(double lModule, int xRes, int yRes, Dimensions dmIn, Dimensions dmOut, out double width)
+        internal ErrorCodes GetBarcodeWidth(double lModule, int xRes, int yRes, Dimensions dmIn, Dimensions dmOut, out double width)
         {
             width = 0;
             if (lModule <= 0 || xRes <= 0 || yRes <= 0 || !Enum.IsDefined(typeof(Dimensions), dmIn) || !Enum.IsDefined(typeof(Dimensions), dmOut))
@@ -217,7 +217,7 @@ namespace Barcodes.Engine
                 {
                     g.Clear(Color.White);
                 }
-                this.renderer.jv(g, new Rectangle(0, 0, w, h), dpi / g.DpiY);
+                this.renderer.Paint(g, new Rectangle(0, 0, w, h), dpi / g.DpiY);
             }
             bmp.SetResolution(dpi, dpi);
             return bmp;

@@ -224,7 +224,7 @@ namespace Barcodes.Engine
 
         /// <summary>
         /// Device pixels one unit of g covers horizontally, or vertically. Display units count as
-        /// pixels, as they are on screens and bitmaps (fk draws in points).
+        /// pixels, as they are on screens and bitmaps (DrawBarcodeToSize draws in points).
         /// </summary>
         private static double DevicePixels(Graphics g, bool vertical)
         {
@@ -243,7 +243,7 @@ namespace Barcodes.Engine
         /// Paints the whole rectangle: the background unless Transparent, then the symbol. The font
         /// size is multiplied by fontScale.
         /// </summary>
-        internal void jv(Graphics g, Rectangle rc, double fontScale)
+        internal void Paint(Graphics g, Rectangle rc, double fontScale)
         {
             this.Draw(g, rc, fontScale);
         }
