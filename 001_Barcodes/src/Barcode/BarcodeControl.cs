@@ -805,8 +805,8 @@ namespace Barcodes.Barcode
             }
             set
             {
-                if ((object)this.engine.GetRenderer().Font != (object)value)
-                { 
+                if (this.engine.GetRenderer().Font != value)
+                {
                     this.engine.GetRenderer().Font = value;
                     base.Font = value;
                     this.Invalidate();
