@@ -70,8 +70,7 @@ namespace Barcodes.Barcode
         }
 
         /// <summary>
-        /// Paints the barcode into the full client rectangle. The 1d passed with it is left exactly
-        /// as it stands.
+        /// Paints the barcode into the full client rectangle, its text at the font's own size (1d).
         /// </summary>
         protected override void OnPaint(PaintEventArgs pe)
         {
@@ -1028,7 +1027,7 @@ namespace Barcodes.Barcode
         }
 
         /// <summary>
-        /// Read-only engine value. No unit is fixed by this code.
+        /// Read-only: the width in pixels at one pixel a module, or 0 when the text cannot be encoded.
         /// </summary>
         [DescriptionAttribute(""), LocalizableAttribute(false), CategoryAttribute("Barcode"), BrowsableAttribute(true)]
         public int MinBarcodeWidth
