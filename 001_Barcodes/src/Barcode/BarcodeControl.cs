@@ -93,14 +93,12 @@ namespace Barcodes.Barcode
         {
             // Combine and Remove build a new delegate each time, so a handler added twice runs
             // twice and one remove takes away one copy.
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.barTextChanged = (System.EventHandler)System.Delegate.Combine(this.barTextChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -122,14 +120,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), BrowsableAttribute(true), LocalizableAttribute(false), DescriptionAttribute("")]
         public event System.EventHandler BarTypeChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.barTypeChanged = (System.EventHandler)System.Delegate.Combine(this.barTypeChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -148,14 +144,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), BrowsableAttribute(true), LocalizableAttribute(false), DescriptionAttribute("")]
         public event System.EventHandler OrientationChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.orientationChanged = (System.EventHandler)System.Delegate.Combine(this.orientationChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -174,14 +168,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), DescriptionAttribute(""), BrowsableAttribute(true), LocalizableAttribute(false)]
         public event System.EventHandler BarAlignChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.barAlignChanged = (System.EventHandler)System.Delegate.Combine(this.barAlignChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -200,14 +192,12 @@ namespace Barcodes.Barcode
         [DescriptionAttribute(""), LocalizableAttribute(false), CategoryAttribute("Barcode"), BrowsableAttribute(true)]
         public event System.EventHandler CalcCheckChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.calcCheckChanged = (System.EventHandler)System.Delegate.Combine(this.calcCheckChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -226,14 +216,12 @@ namespace Barcodes.Barcode
         [BrowsableAttribute(true), LocalizableAttribute(false), CategoryAttribute("Barcode"), DescriptionAttribute("")]
         public event System.EventHandler Code128CharSetChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.code128CharSetChanged = (System.EventHandler)System.Delegate.Combine(this.code128CharSetChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -252,14 +240,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), LocalizableAttribute(false), BrowsableAttribute(true), DescriptionAttribute("")]
         public event System.EventHandler TextColorChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.textColorChanged = (System.EventHandler)System.Delegate.Combine(this.textColorChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -278,14 +264,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), BrowsableAttribute(true), LocalizableAttribute(false), DescriptionAttribute("")]
         public event System.EventHandler TransparentChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.transparentChanged = (System.EventHandler)System.Delegate.Combine(this.transparentChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -304,14 +288,12 @@ namespace Barcodes.Barcode
         [LocalizableAttribute(false), BrowsableAttribute(true), DescriptionAttribute(""), CategoryAttribute("Barcode")]
         public event System.EventHandler TextAlignChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.textAlignChanged = (System.EventHandler)System.Delegate.Combine(this.textAlignChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -330,14 +312,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), LocalizableAttribute(false), BrowsableAttribute(true), DescriptionAttribute("")]
         public event System.EventHandler ShowCheckChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.showCheckChanged = (System.EventHandler)System.Delegate.Combine(this.showCheckChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -356,14 +336,12 @@ namespace Barcodes.Barcode
         [DescriptionAttribute(""), LocalizableAttribute(false), BrowsableAttribute(true), CategoryAttribute("Barcode")]
         public event System.EventHandler ShowGuardChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.showGuardChanged = (System.EventHandler)System.Delegate.Combine(this.showGuardChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -382,14 +360,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), LocalizableAttribute(false), BrowsableAttribute(true), DescriptionAttribute("")]
         public event System.EventHandler ShowStStChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.showStStChanged = (System.EventHandler)System.Delegate.Combine(this.showStStChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -408,14 +384,12 @@ namespace Barcodes.Barcode
         [BrowsableAttribute(true), LocalizableAttribute(false), CategoryAttribute("Barcode"), DescriptionAttribute("")]
         public event System.EventHandler ShowTextChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.showTextChanged = (System.EventHandler)System.Delegate.Combine(this.showTextChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -434,14 +408,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), LocalizableAttribute(false), DescriptionAttribute(""), BrowsableAttribute(true)]
         public event System.EventHandler TextBottomTopChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.textBottomTopChanged = (System.EventHandler)System.Delegate.Combine(this.textBottomTopChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -460,14 +432,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), BrowsableAttribute(true), LocalizableAttribute(false), DescriptionAttribute("")]
         public event System.EventHandler TxtFullIndentsChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.txtFullIndentsChanged = (System.EventHandler)System.Delegate.Combine(this.txtFullIndentsChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -486,14 +456,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), LocalizableAttribute(false), BrowsableAttribute(true), DescriptionAttribute("")]
         public event System.EventHandler ShowQuietZoneChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.showQuietZoneChanged = (System.EventHandler)System.Delegate.Combine(this.showQuietZoneChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -512,14 +480,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), DescriptionAttribute(""), LocalizableAttribute(false), BrowsableAttribute(true)]
         public event System.EventHandler NonPrintingToTxtChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.nonPrintingToTxtChanged = (System.EventHandler)System.Delegate.Combine(this.nonPrintingToTxtChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -538,14 +504,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), DescriptionAttribute(""), BrowsableAttribute(true), LocalizableAttribute(false)]
         public event System.EventHandler JPEGQualityChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.jpegQualityChanged = (System.EventHandler)System.Delegate.Combine(this.jpegQualityChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -564,14 +528,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), DescriptionAttribute(""), BrowsableAttribute(true), LocalizableAttribute(false)]
         public event System.EventHandler BarWidthReductionChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.barWidthReductionChanged = (System.EventHandler)System.Delegate.Combine(this.barWidthReductionChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
@@ -590,14 +552,12 @@ namespace Barcodes.Barcode
         [CategoryAttribute("Barcode"), DescriptionAttribute(""), BrowsableAttribute(true), LocalizableAttribute(false)]
         public event System.EventHandler Wide2NarrowRatioChanged
         {
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             add
             {
                 this.wide2NarrowRatioChanged = (System.EventHandler)System.Delegate.Combine(this.wide2NarrowRatioChanged, value);
             }
 
-            [CompilerGenerated]
             [MethodImpl(MethodImplOptions.Synchronized)]
             remove
             {
