@@ -15,10 +15,10 @@ namespace Barcodes.PDF417.Internals
 		/// Marks an entry that switches compaction mode, so it is not read as data.
 		/// </summary>
 		public bool   IsLatched;
-		public CodewordEntry(ushort cw,bool Flag)
+		public CodewordEntry(ushort cw,bool isLatched)
 		{
 			Codeword = cw;
-			IsLatched = Flag;
+			IsLatched = isLatched;
 		}
 	}
 }
